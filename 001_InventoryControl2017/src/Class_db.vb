@@ -208,6 +208,8 @@ Public Class Class_db
                             If Not IsDBNull(reader("PurchaseUnitPrice")) Then
                                 .TextBox8.Text = reader("PurchaseUnitPrice")
                                 .Label37.Text = reader("PurchaseUnitPrice")
+                            Else
+                                .Label37.Text = "0.0000"
                             End If
                             If Not IsDBNull(reader("VendorIDNumber")) Then
                                 .TextBox9.Text = Trim(reader("VendorIDNumber"))
@@ -219,6 +221,8 @@ Public Class Class_db
                             If Not IsDBNull(reader("VendorFullName")) Then
                                 .TextBox10.Text = Trim(reader("VendorFullName"))
                                 .Label39.Text = Trim(reader("VendorFullName"))
+                            Else
+                                .Label39.Text = ""
                             End If
                             If Not IsDBNull(reader("LowLevel")) Then
                                 .TextBox12.Text = Trim(reader("LowLevel"))

@@ -248,8 +248,10 @@ Partial Class frmMain
         Me.TabPage2.Controls.Add(Me.Label128)
         Me.TabPage2.Controls.Add(Me.Label41)
         Me.TabPage2.Controls.Add(Me.DataGridView1)
+        Me.TabPage2.Location = New System.Drawing.Point(4, 22)
         Me.TabPage2.Name = "TabPage2"
         Me.TabPage2.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPage2.Size = New System.Drawing.Size(776, 546)
         Me.TabPage2.TabIndex = 1
         Me.TabPage2.Text = "Inventory"
         Me.TabPage2.UseVisualStyleBackColor = True
@@ -930,9 +932,10 @@ Partial Class frmMain
         '
         'DataGridView1
         '
+        Me.DataGridView1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.DataGridView1.Location = New System.Drawing.Point(216, 214)
         Me.DataGridView1.Name = "DataGridView1"
-        Me.DataGridView1.Size = New System.Drawing.Size(750, 316)
+        Me.DataGridView1.Size = New System.Drawing.Size(554, 316)
         Me.DataGridView1.TabIndex = 80
         Me.DataGridView1.AllowUserToAddRows = False
         Me.DataGridView1.AllowUserToDeleteRows = False

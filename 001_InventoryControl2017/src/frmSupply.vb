@@ -34,6 +34,7 @@ Public Class frmSupply
         frmAddressBook.SupplierNumber = supplierNumber
         Me.Enabled = False
         frmAddressBook.Show()
+        frmAddressBook.BringToFront()
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
