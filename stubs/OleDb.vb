@@ -1,6 +1,7 @@
 ' Stand-in for the Jet OLE DB provider (System.Data.OleDb), which this machine does not have.
 ' It hands every call on to SQLite through Mono.Data.Sqlite; the database file is the one the
-' connection string names. Only the members that the program calls are here.
+' connection string names. Only the members that the program calls are here. Text compares and
+' LIKE ignore case for every letter, as Jet does (SQLite's own NOCASE and LIKE fold A-Z only).
 Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 
@@ -11,6 +12,11 @@ Namespace Global.System.Data.OleDb
 
         Friend Connection As SqliteConnection
         Friend Readers As New List(Of SqliteDataReader)
+
+        Shared Sub New()
+            SqliteFunction.RegisterFunction(GetType(JetNoCase))
+            SqliteFunction.RegisterFunction(GetType(JetLike))
+        End Sub
 
         Public Sub New(connectionString As String)
             Dim dataSource As String = Regex.Match(connectionString, "Data Source=([^;]*)").Groups(1).Value
@@ -34,6 +40,25 @@ Namespace Global.System.Data.OleDb
             Close()
             Connection.Dispose()
         End Sub
+    End Class
+
+    <SqliteFunction(Name:="NOCASE", FuncType:=FunctionType.Collation)>
+    Friend Class JetNoCase
+        Inherits SqliteFunction
+        Public Overrides Function Compare(param1 As String, param2 As String) As Integer
+            Return String.Compare(param1, param2, StringComparison.InvariantCultureIgnoreCase)
+        End Function
+    End Class
+
+    ' value LIKE pattern, with Jet's ANSI wildcards % and _.
+    <SqliteFunction(Name:="like", Arguments:=2, FuncType:=FunctionType.Scalar)>
+    Friend Class JetLike
+        Inherits SqliteFunction
+        Public Overrides Function Invoke(args() As Object) As Object
+            If IsDBNull(args(0)) OrElse IsDBNull(args(1)) Then Return DBNull.Value
+            Dim pattern As String = "^" & Regex.Escape(CStr(args(0))).Replace("%", ".*").Replace("_", ".") & "$"
+            Return If(Regex.IsMatch(CStr(args(1)), pattern, RegexOptions.IgnoreCase Or RegexOptions.Singleline Or RegexOptions.CultureInvariant), 1, 0)
+        End Function
     End Class
 
     Public Class OleDbParameterCollection

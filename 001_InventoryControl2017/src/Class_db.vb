@@ -612,7 +612,7 @@ Public Class Class_db
                         & "ItemID,Item,Description,UOM,Barcode,LowLevel,Sales,SalesUnitPrice) " _
                         & "values (2,'00001',?,?,?,'" _
                         & IDString & "',?,?,?,?," _
-                        & CType(.TextBox12.Text, Decimal) & "," & salesCheckBit & "," & CType(.TextBox8.Text, Decimal) & ")"
+                        & CType(.TextBox12.Text, Decimal) & "," & salesCheckBit & "," & CType(.TextBox11.Text, Decimal) & ")"
                         Dim TheCommand As OleDb.OleDbCommand = New OleDb.OleDbCommand(CommandString, TheConnection)
                         TheCommand.Parameters.AddWithValue("@MasterCategory", .ComboBox2.Text.Trim())
                         TheCommand.Parameters.AddWithValue("@SubCategory", .ComboBox3.Text.Trim())

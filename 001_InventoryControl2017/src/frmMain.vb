@@ -259,7 +259,7 @@ Partial Public Class frmMain
             Class_db.CleanBoxes()
             Mode_ = "ItemName"
             If CheckBox1.Checked = True And Trim(TextBox1.Text) <> "" Then
-                Class_db.FillSimularItems(Class_db.ocistiText(Trim(TextBox1.Text)), Mode_)
+                Class_db.FillSimularItems(Trim(TextBox1.Text), Mode_)
             Else
                 ListBox1.Items.Clear()
                 ListBox2.Items.Clear()
@@ -275,7 +275,7 @@ Partial Public Class frmMain
         If CheckBox5.Checked Then
             Class_db.FillSimularItems("", "Category")
         Else
-            Class_db.FillSimularItems(Class_db.ocistiText(Trim(TextBox1.Text)), Mode_)
+            Class_db.FillSimularItems(Trim(TextBox1.Text), Mode_)
         End If
     End Sub
 
@@ -299,7 +299,7 @@ Partial Public Class frmMain
         Select Case Mode_
             Case "ItemName"
 
-                Class_db.FillSimularItems(Class_db.ocistiText(Trim(TextBox1.Text)), Mode_)
+                Class_db.FillSimularItems(Trim(TextBox1.Text), Mode_)
 
 
             Case Else
