@@ -117,6 +117,7 @@ Public Module Harness
 
     ''' <summary>Starts Inventory's main form as the program does and waits until it is active.</summary>
     Public Function StartInventory() As Inventory_Control_2017.frmMain
+        Ticker.Start()
         Dim main As Inventory_Control_2017.frmMain = Inventory_Control_2017.My.MyProject.Forms.frmMain
         main.Show()
         WaitFor(Function() main.frmLoaded, "the Inventory window")
@@ -134,5 +135,40 @@ Public Module Harness
 
     Public Sub Check(condition As Boolean, what As String)
         If Not condition Then Throw New Exception(what & ". Messages: " & String.Join(" | ", Messages))
+    End Sub
+End Module
+
+''' <summary>Runs Inventory as its own process, for the jobs that end the program, and drives it with xdotool.</summary>
+Public Module Outside
+    Public Function RunInventory() As Process
+        Dim start As New ProcessStartInfo("mono", """" & Path.Combine(Folder, "Inventory Control 2017.exe") & """") With {.UseShellExecute = False, .WorkingDirectory = Folder}
+        start.EnvironmentVariables("MONO_IOMAP") = "all"
+        Return Process.Start(start)
+    End Function
+
+    Public Function XDo(args As String) As String
+        Using p As Process = Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim output As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return output.Trim()
+        End Using
+    End Function
+
+    ''' <summary>The id of the first shown window whose name matches.</summary>
+    Public Function WaitWindow(name As String, Optional seconds As Integer = 30) As String
+        Dim id As String = ""
+        WaitFor(Function()
+                    id = XDo("search --onlyvisible --name """ & name & """").Split(CChar(vbLf)).First()
+                    Return id <> ""
+                End Function, "window " & name, seconds)
+        Threading.Thread.Sleep(500)
+        Return id
+    End Function
+
+    ''' <summary>Clicks a point given in the window's design size; Mono scales forms to its font.</summary>
+    Public Sub ClickAt(window As String, designWidth As Integer, x As Integer, y As Integer)
+        Dim width As Integer = CInt(XDo("getwindowgeometry --shell " & window).Split(CChar(vbLf)).First(Function(l) l.StartsWith("WIDTH=")).Substring(6))
+        XDo(String.Format("mousemove --window {0} {1} {2} click 1", window, CInt(x * width / designWidth), CInt(y * width / designWidth)))
+        Threading.Thread.Sleep(300)
     End Sub
 End Module

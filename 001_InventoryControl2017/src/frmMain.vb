@@ -87,6 +87,8 @@ Partial Public Class frmMain
                 End If
                 If System.IO.File.Exists(Application.StartupPath & "\Backup\glin.bak") = False Then
                     System.IO.File.Copy(Application.StartupPath & "\Data\glin.mdb", Application.StartupPath & "\Backup\glin.bak")
+                    ' Dated by the copy, as Windows dates a copy's creation (Mono gives the older of its write and change times).
+                    System.IO.File.SetLastWriteTime(Application.StartupPath & "\Backup\glin.bak", Now)
                 End If
 
             End Try

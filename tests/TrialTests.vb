@@ -1,0 +1,108 @@
+Imports System.Reflection
+
+''' <summary>Trial, licence and install key (frmMain.GetApplicationRegistry and GetRegister, frmTrial).</summary>
+Public Class TrialTests
+    Private ReadOnly key As String = "SOFTWARE\VELDAZO_Int\sInventory"
+
+    ' The first run's own key and files, as if that run was the given number of days ago.
+    Private Sub FirstRunDaysAgo(days As Integer, Optional backupToo As Boolean = True)
+        StartInventory()
+        CloseAll()
+        Dim k As RegistryKey = Registry.LocalMachine.OpenSubKey(key, True)
+        k.SetValue("sd", CDate(k.GetValue("sd")).AddDays(-days))
+        k.Close()
+        For Each f As String In If(backupToo, {"settings.dta", "Backup/glin.bak"}, {"settings.dta"})
+            File.SetLastWriteTime(Path.Combine(Folder, f), File.GetLastWriteTime(Path.Combine(Folder, f)).AddDays(-days))
+        Next
+    End Sub
+
+    Private Function Value(name As String) As Object
+        Using k As RegistryKey = Registry.LocalMachine.OpenSubKey(key)
+            Return k.GetValue(name)
+        End Using
+    End Function
+
+    Private Function Trial() As Inventory_Control_2017.frmTrial
+        WaitFor(Function() Application.OpenForms.OfType(Of Inventory_Control_2017.frmTrial).Any(), "frmTrial")
+        Return Application.OpenForms.OfType(Of Inventory_Control_2017.frmTrial).First()
+    End Function
+
+    ' OK on the program's message box, after the time a user takes to read it (Mono writes the
+    ' registry a few seconds after a change).
+    Private Sub AnswerMessage()
+        Dim box As String = WaitWindow("^Inventory 2017 version")
+        Threading.Thread.Sleep(4000)
+        XDo("windowactivate --sync " & box & " key Return")
+    End Sub
+
+    Private Sub Ends(p As Process, what As String)
+        Check(p.WaitForExit(15000), what & " ends the program")
+    End Sub
+
+    Public Sub TestLaterTrialDayShowsKeyAndContinues()
+        ' The database is older than the first run, as an installed one is.
+        File.SetLastWriteTime(Path.Combine(Folder, "Data/glin.mdb"), Now.AddDays(-3))
+        Dim firstKey As String = StartInventory().cID
+        Check(CStr(Value("Warning")).StartsWith("Please note"), "the first run writes the warning")
+        Check(Not Application.OpenForms.OfType(Of Inventory_Control_2017.frmTrial).Any(), "no trial form on the first day")
+        CloseAll()
+        FirstRunDaysAgo(1)
+        Dim main = StartInventory()
+        Dim form = Trial()
+        Check(main.Text.EndsWith(" - Trial version") AndAlso Not main.Enabled AndAlso form.TopMost, "trial form over the disabled window: " & main.Text)
+        Check(form.TextBox1.Text = firstKey AndAlso firstKey.Length = 16, "the same install key on every start: " & form.TextBox1.Text)
+        form.Button2.PerformClick()
+        Pump()
+        Check(main.Enabled AndAlso form.IsDisposed, "Continue gives the window back")
+        main.LinkLabel8.GetType().GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main.LinkLabel8, {New LinkLabelLinkClickedEventArgs(main.LinkLabel8.Links(0))})
+        Check(Trial().Visible AndAlso Not main.Enabled, "LinkLabel8 opens the trial form")
+    End Sub
+
+    Public Sub TestTrialOverKeepsFormAndClosingEnds()
+        For Each datesAgree As Boolean In {True, False}
+            Reset()
+            If datesAgree Then FirstRunDaysAgo(16) Else FirstRunDaysAgo(1, backupToo:=False)
+            Using p As Process = RunInventory()
+                Dim form As String = WaitWindow("Registration")
+                ClickAt(form, 420, 363, 132)
+                Threading.Thread.Sleep(1000)
+                Check(Not p.HasExited AndAlso XDo("search --onlyvisible --name Registration") = form, "Continue keeps the form when the trial is over")
+                XDo("windowactivate --sync " & form & " key alt+F4")
+                Ends(p, "closing the trial form")
+            End Using
+        Next
+    End Sub
+
+    Public Sub TestWrongLicenceCodeIsClearedAndEnds()
+        FirstRunDaysAgo(1)
+        Using p As Process = RunInventory()
+            Dim form As String = WaitWindow("Registration")
+            ClickAt(form, 420, 250, 98)
+            XDo("type 123456789")
+            ClickAt(form, 420, 145, 132)
+            AnswerMessage()
+            Ends(p, "a wrong licence code")
+        End Using
+        Check(CStr(Value("License")) = "", "the wrong code is cleared")
+    End Sub
+
+    Public Sub TestTemporaryLicenceMismatchedOrExpiredEnds()
+        For Each expired As Boolean In {False, True}
+            Reset()
+            FirstRunDaysAgo(20)
+            Dim k As RegistryKey = Registry.LocalMachine.OpenSubKey(key, True)
+            k.SetValue("License", "178923635247894-TCL")
+            k.SetValue("bdte", Today.AddDays(-20))
+            k.Close()
+            If expired Then
+                File.WriteAllText(Path.Combine(Folder, "tlc.dta"), "")
+                File.SetLastWriteTime(Path.Combine(Folder, "tlc.dta"), Today.AddDays(-20))
+            End If
+            Using p As Process = RunInventory()
+                AnswerMessage()
+                Ends(p, If(expired, "an expired", "a mismatched") & " temporary licence")
+            End Using
+            Check(CStr(Value("License")) = "" AndAlso Year(CDate(Value("bdte"))) = 2000, "the temporary licence is cleared")
+        Next
+    End Sub
+End Class
