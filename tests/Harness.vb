@@ -25,6 +25,8 @@ Public Module Harness
                 cmd.ExecuteNonQuery()
             End Using
         End Using
+        ' Mono's Reset resets only the values already loaded, so read one first (loads all of them).
+        Dim loaded As Boolean = Inventory_Control_2017.My.MySettings.Default.AutoSearch
         Inventory_Control_2017.My.MySettings.Default.Reset()
         Ticker.Start()
     End Sub
@@ -135,4 +137,66 @@ Public Module Harness
     Public Sub Check(condition As Boolean, what As String)
         If Not condition Then Throw New Exception(what & ". Messages: " & String.Join(" | ", Messages))
     End Sub
+End Module
+
+''' <summary>Helpers for clicks that have no button, Mono's file and folder dialogs, and windows of other programs.</summary>
+Public Module MoreHarness
+    ''' <summary>Clicks a label, link or picture as the mouse does: LinkClicked on a link, Click on the rest.</summary>
+    Public Sub ClickOn(target As Control)
+        Dim link As LinkLabel = TryCast(target, LinkLabel)
+        Dim e As EventArgs = If(link Is Nothing, EventArgs.Empty, New LinkLabelLinkClickedEventArgs(link.Links(0)))
+        target.GetType().GetMethod(If(link Is Nothing, "OnClick", "OnLinkClicked"), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
+    End Sub
+
+    ''' <summary>Answers Mono's next file or folder dialog as a user would: types the path as the file
+    ''' name, or walks the folder tree down to it, then clicks Open, Save or OK; Nothing clicks Cancel.</summary>
+    Public Sub ChoosePath(path As String)
+        OnDialog(Sub(f)
+                     ' A dialog component shows the same window each time: let the next showing be answered too.
+                     AddHandler f.VisibleChanged, Sub() If Not f.Visible Then f.Tag = Nothing
+                     Dim tree As TreeView = Find(Of TreeView)(f, Function(t) True)
+                     If path Is Nothing Then
+                         Click(f, "Cancel")
+                     ElseIf tree Is Nothing Then
+                         ' As a user would, wait until the dialog has drawn its picture thumbnails (a click before
+                         ' that hangs Mono), and go to a folder that exists (Open fails in one that is gone).
+                         Pump(500)
+                         ClickOn(Find(Of Control)(f, Function(c) c.Text = "Personal"))
+                         Pump(500)
+                         Find(Of ComboBox)(f, Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                         Find(Of Button)(f, Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                     Else
+                         Dim want As String = path.TrimEnd("/"c) & "/"
+                         Dim node As TreeNode = tree.Nodes(0)
+                         node.Expand()
+                         node = node.Nodes.Cast(Of TreeNode).First(Function(n) CStr(n.Tag) = "MyComputer://")
+                         Do
+                             node.Expand()
+                             node = node.Nodes.Cast(Of TreeNode).First(Function(n) want.StartsWith(CStr(n.Tag).TrimEnd("/"c) & "/"))
+                         Loop Until CStr(node.Tag).TrimEnd("/"c) & "/" = want
+                         tree.SelectedNode = node
+                         Click(f, "OK")
+                     End If
+                 End Sub)
+    End Sub
+
+    ''' <summary>Runs xdotool on the test display and returns what it prints.</summary>
+    Public Function Xdotool(args As String) As String
+        Using p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+            Dim text As String = p.StandardOutput.ReadToEnd()
+            p.StandardError.ReadToEnd() ' X errors about windows that closed meanwhile
+            p.WaitForExit()
+            Return text
+        End Using
+    End Function
+
+    ''' <summary>Waits for a shown window whose title matches the pattern (other than the one given) and returns its id.</summary>
+    Public Function WaitWindow(pattern As String, Optional except As String = "") As String
+        Dim found As String = Nothing
+        WaitFor(Function()
+                    found = Xdotool("search --onlyvisible --name """ & pattern & """").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault(Function(w) w <> except)
+                    Return found IsNot Nothing
+                End Function, "a window " & pattern, 30)
+        Return found
+    End Function
 End Module

@@ -243,7 +243,7 @@ Public Class Class_db
                                 If Not IsDBNull(reader("Picture")) Then
                                     ' The column holds a file name relative to the PicturesFolder
                                     ' setting, not a full path.
-                                    .PictureBox1.Image = Image.FromFile(My.Settings.PicturesFolder.Trim() & "\" & reader("Picture"))
+                                    .PictureBox1.Image = Image.FromFile((My.Settings.PicturesFolder.Trim() & "\" & reader("Picture")).Replace("\"c, IO.Path.DirectorySeparatorChar))
                                 Else
                                     .PictureBox1.Image = Nothing
                                 End If

@@ -191,7 +191,7 @@ Partial Public Class frmMain
                 FileCopy(OpenFileDialog1.FileName, My.Settings.PicturesFolder.Trim & "\" & OpenFileDialog1.SafeFileName)
 RENAMED:
                 ' Image.FromFile keeps the file open for as long as the Image lives.
-                PictureBox1.Image = Image.FromFile(My.Settings.PicturesFolder.Trim & "\" & OpenFileDialog1.SafeFileName)
+                PictureBox1.Image = Image.FromFile((My.Settings.PicturesFolder.Trim & "\" & OpenFileDialog1.SafeFileName).Replace("\"c, IO.Path.DirectorySeparatorChar))
                 ' Only the bare file name is stored. The folder comes from My.Settings when the
                 ' file is opened, so changing the folder setting changes where every stored name
                 ' is looked up.

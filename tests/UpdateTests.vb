@@ -1,0 +1,85 @@
+''' <summary>Checking for updates and updating, against the update server stand-in reached as the web proxy.</summary>
+Public Class UpdateTests
+    Private ReadOnly Work As String = Path.Combine(Folder, "updtests")
+
+    ''' <summary>Starts stubs/update-server on a free port, serving the folder given (its own when Nothing).</summary>
+    Private Function Serve(folder As String, ByRef proxy As String) As Diagnostics.Process
+        Dim server As String = Path.GetFullPath(Path.Combine(Harness.Folder, "../../../../stubs/update-server/server.py"))
+        Dim p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("python3", "-u """ & server & """ 0 """ & If(folder, Path.GetDirectoryName(server)) & """") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+        proxy = "http://127.0.0.1:" & p.StandardOutput.ReadLine()
+        Return p
+    End Function
+
+    Public Sub TestCheckAsksOrSaysUpToDateOrCannotConnect()
+        Dim page As String = Path.Combine(Work, "inv/inv_Current_Version.html")
+        Directory.CreateDirectory(Path.GetDirectoryName(page))
+        Dim proxy As String = Nothing
+        Dim server = Serve(Work, proxy)
+        Environment.SetEnvironmentVariable("http_proxy", proxy)
+        Try
+            Dim main = StartInventory()
+            File.WriteAllText(page, "<html>" & vbCrLf & "<body>" & vbCrLf & "World version: 1.0.1.0" & vbCrLf & "</body>" & vbCrLf & "</html>" & vbCrLf)
+            Reply("No") : ClickOn(main.LinkLabel9)
+            WaitFor(Function() Messages.Count = 1, "the update question")
+            Check(Messages(0).EndsWith(": The new version is available. Do you want to update your software now?"), "newer version offered")
+            Pump()
+            Check(Not File.Exists(Path.Combine(Folder, "inv.update")) AndAlso Not File.Exists(Path.Combine(Folder, "Inventory Control 2017.old")), "No leaves the program as it is")
+
+            File.WriteAllText(page, "World version: 1.0.0.0" & vbCrLf)
+            Reply("OK") : ClickOn(main.LinkLabel9)
+            WaitFor(Function() Messages.Count = 2, "the answer")
+            Check(Messages(1).EndsWith(": Your version is up to date."), "same version")
+
+            server.Kill()
+            server.WaitForExit()
+            Reply("OK") : ClickOn(main.LinkLabel9)
+            WaitFor(Function() Messages.Count = 3, "the answer")
+            Check(Messages(2).Contains(": Failed to connect server."), "no server")
+        Finally
+            If Not server.HasExited Then server.Kill()
+            Environment.SetEnvironmentVariable("http_proxy", Nothing)
+            Directory.Delete(Work, True)
+        End Try
+    End Sub
+
+    ''' <summary>The update renames the program's exe and calls Application.Restart, which would end this
+    ''' runner and start it again: so it runs out of process, from a copy of the program's folder.</summary>
+    Public Sub TestUpdateReplacesProgramAndRestarts()
+        For Each d As String In {"Data", "Backup"}
+            Directory.CreateDirectory(Path.Combine(Work, d))
+        Next
+        For Each f As String In Directory.GetFiles(Folder).Append(Path.Combine(Folder, "Data/glin.mdb"))
+            File.Copy(f, Path.Combine(Work, f.Substring(Folder.Length + 1)), True)
+        Next
+        Dim exe As String = Path.Combine(Work, "Inventory Control 2017.exe")
+        Dim original As Byte() = File.ReadAllBytes(exe)
+        Dim proxy As String = Nothing
+        Dim server = Serve(Nothing, proxy)
+        Dim start As New Diagnostics.ProcessStartInfo("mono", """" & exe & """") With {.UseShellExecute = False, .WorkingDirectory = Work}
+        start.EnvironmentVariables("http_proxy") = proxy
+        Dim program = Diagnostics.Process.Start(start)
+        Try
+            Dim main As String = WaitWindow("^Inventory 2017 version")
+            For Each settingsTabThenCheckForUpdates As String In {" 140 10", " 50 210"}
+                Pump(1000)
+                Xdotool("mousemove --window " & main & settingsTabThenCheckForUpdates & " click 1")
+            Next
+            Xdotool("windowactivate --sync " & WaitWindow("^Inventory 2017 version", main) & " key Return")
+            Xdotool("windowactivate --sync " & WaitWindow("^1\.0\.0\.0$") & " key Return")
+            WaitFor(Function() program.HasExited, "the program to end for its restart")
+            Dim update As Byte() = File.ReadAllBytes(Path.Combine(Folder, "../../../../stubs/update-server/Download/inv.update"))
+            Check(File.ReadAllBytes(Path.Combine(Work, "Inventory Control 2017.old")).SequenceEqual(original) AndAlso
+                  File.ReadAllBytes(exe).SequenceEqual(update) AndAlso Not File.Exists(Path.Combine(Work, "inv.update")), "exe renamed to .old and the download put in its place")
+            WaitWindow("^Inventory 2017 version")
+        Finally
+            For Each p As Diagnostics.Process In Diagnostics.Process.GetProcesses()
+                Try
+                    If File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains(exe) Then p.Kill()
+                Catch ex As IOException
+                End Try
+            Next
+            server.Kill()
+            Directory.Delete(Work, True)
+        End Try
+    End Sub
+End Class
