@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>Trial, licence and install key (frmMain.GetApplicationRegistry and GetRegister, frmTrial).</summary>
 Public Class TrialTests
     Private ReadOnly key As String = "SOFTWARE\VELDAZO_Int\sInventory"
@@ -32,7 +30,7 @@ Public Class TrialTests
     Private Sub AnswerMessage()
         Dim box As String = WaitWindow("^Inventory 2017 version")
         Threading.Thread.Sleep(4000)
-        XDo("windowactivate --sync " & box & " key Return")
+        Xdotool("windowactivate --sync " & box & " key Return")
     End Sub
 
     Private Sub Ends(p As Process, what As String)
@@ -54,7 +52,7 @@ Public Class TrialTests
         form.Button2.PerformClick()
         Pump()
         Check(main.Enabled AndAlso form.IsDisposed, "Continue gives the window back")
-        main.LinkLabel8.GetType().GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main.LinkLabel8, {New LinkLabelLinkClickedEventArgs(main.LinkLabel8.Links(0))})
+        ClickOn(main.LinkLabel8)
         Check(Trial().Visible AndAlso Not main.Enabled, "LinkLabel8 opens the trial form")
     End Sub
 
@@ -66,8 +64,8 @@ Public Class TrialTests
                 Dim form As String = WaitWindow("Registration")
                 ClickAt(form, 420, 363, 132)
                 Threading.Thread.Sleep(1000)
-                Check(Not p.HasExited AndAlso XDo("search --onlyvisible --name Registration") = form, "Continue keeps the form when the trial is over")
-                XDo("windowactivate --sync " & form & " key alt+F4")
+                Check(Not p.HasExited AndAlso Xdotool("search --onlyvisible --name Registration").Trim() = form, "Continue keeps the form when the trial is over")
+                Xdotool("windowactivate --sync " & form & " key alt+F4")
                 Ends(p, "closing the trial form")
             End Using
         Next
@@ -78,7 +76,7 @@ Public Class TrialTests
         Using p As Process = RunInventory()
             Dim form As String = WaitWindow("Registration")
             ClickAt(form, 420, 250, 98)
-            XDo("type 123456789")
+            Xdotool("type 123456789")
             ClickAt(form, 420, 145, 132)
             AnswerMessage()
             Ends(p, "a wrong licence code")
