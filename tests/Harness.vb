@@ -135,4 +135,18 @@ Public Module Harness
     Public Sub Check(condition As Boolean, what As String)
         If Not condition Then Throw New Exception(what & ". Messages: " & String.Join(" | ", Messages))
     End Sub
+
+    ''' <summary>Raises a control's event as the user's action does, e.g. Raise(link, "LinkClicked", args).</summary>
+    Public Sub Raise(c As Control, eventName As String, e As EventArgs)
+        c.GetType().GetMethod("On" & eventName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
+    End Sub
+
+    ''' <summary>Answers the next (Mono) open or save file dialog: types the path as the file name and confirms.</summary>
+    Public Sub ChooseFile(fileName As String)
+        OnDialog(Sub(f)
+                     Pump(1000) ' as a user would: confirming while Mono still makes thumbnails deadlocks
+                     Find(Of ComboBox)(f, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
+                     Click(f, If(Find(Of Button)(f, Function(b) b.Text = "Save") Is Nothing, "Open", "Save"))
+                 End Sub)
+    End Sub
 End Module

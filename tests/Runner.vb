@@ -6,6 +6,8 @@ Imports System.Reflection
 ''' </summary>
 Module Runner
     Function Main(args() As String) As Integer
+        ' Started again by PslTests with the argument Inventory gives PSL: runs one PSL job here.
+        If args.Length = 1 AndAlso args(0).Contains("^.^") Then Return PslTests.Child()
         Dim passed As Integer = 0, failed As Integer = 0
         For Each t As Type In GetType(Runner).Assembly.GetTypes().Where(Function(x) x.Name.EndsWith("Tests")).OrderBy(Function(x) x.Name)
             For Each m As MethodInfo In t.GetMethods(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly).Where(Function(x) x.Name.StartsWith("Test"))

@@ -213,7 +213,7 @@ Partial Public Class frmMain
             End If
             If Strings.Trim(LabelPath) <> "" Then
                 Dim str As String = encryptedString(Format(Now, "ddhhYYYYmm"))
-                System.Diagnostics.Process.Start(Application.StartupPath & "\Production and Shipping labels.exe", str & "^.^" & Strings.Trim(LabelPath))
+                System.Diagnostics.Process.Start(IO.Path.Combine(Application.StartupPath, "Production and Shipping labels.exe"), str & "^.^" & Strings.Trim(LabelPath))
             Else
                 Dim resultMsg As Integer
                 resultMsg = MessageBox.Show("You don't have a label created for this item. Do you want to select an exiting file/label?", Me.Text, MessageBoxButtons.YesNo)
@@ -228,14 +228,14 @@ Partial Public Class frmMain
                             Dim FileName As String 'get file name from user
                             FileName = InputBox("Enter File name:", "New filename", Me.TextBox4.Text.Trim)
                             If FileName.Trim <> "" Then 'user did not cancel input box
-                                Dim PathName As String = FilePath & "\" & FileName.Trim & ".psl"
+                                Dim PathName As String = IO.Path.Combine(FilePath, FileName.Trim & ".psl")
                                 If Len(FileName) <= 250 Then
                                     FileOpen(1, PathName, OpenMode.Output)
                                     FileClose(1)
                                     If Class_db.UpdateLabel(TextBox4.Text.Trim, PathName) Then
                                         LabelPath = PathName
                                         Dim str As String = encryptedString(Format(Now, "ddhhYYYYmm"))
-                                        System.Diagnostics.Process.Start(Application.StartupPath & "\Production and Shipping labels.exe", str & "^.^" & PathName)
+                                        System.Diagnostics.Process.Start(IO.Path.Combine(Application.StartupPath, "Production and Shipping labels.exe"), str & "^.^" & PathName)
                                     End If
                                 Else
                                     MessageBox.Show("Maximum of 250 characters is limit. Please copy the file in another directory or create share for the current folder", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -251,7 +251,7 @@ Partial Public Class frmMain
                         If Class_db.UpdateLabel(TextBox4.Text.Trim, filenameandpath) Then
                             LabelPath = filenameandpath
                             Dim str As String = encryptedString(Format(Now, "ddhhYYYYmm"))
-                            System.Diagnostics.Process.Start(Application.StartupPath & "\Production and Shipping labels.exe", str & "^.^" & LabelPath)
+                            System.Diagnostics.Process.Start(IO.Path.Combine(Application.StartupPath, "Production and Shipping labels.exe"), str & "^.^" & LabelPath)
                         End If
                     Else
                         MessageBox.Show("Maximum of 250 characters is limit. Please copy the file in another directory or create share for the current folder", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)

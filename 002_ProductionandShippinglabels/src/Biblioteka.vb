@@ -74,16 +74,21 @@ Namespace Biblioteka
                         g.DrawString(caption, f, bars, New RectangleF(0, barHeight, width, height - barHeight), under)
                     End Using
                 End If
-                Dim moduleWidth As Single = CSng(width / modules)
-                Dim position As Integer = 0
+                ' Whole-pixel modules keep every bar and space sharp; the symbol is centred with a
+                ' quiet zone of at least ten modules on each side, as the standards ask of a reader.
+                Dim moduleWidth As Integer = Math.Max(1, width \ (modules + 20))
+                Dim position As Integer = (width - modules * moduleWidth) \ 2
                 For i As Integer = 0 To widths.Length - 1
-                    Dim w As Integer = Val(widths(i))
-                    If i Mod 2 = 0 Then g.FillRectangle(bars, position * moduleWidth, 0, w * moduleWidth, barHeight)
+                    Dim w As Integer = Val(widths(i)) * moduleWidth
+                    If i Mod 2 = 0 Then g.FillRectangle(bars, position, 0, w, barHeight)
                     position += w
                 Next
             End Using
-            img.RotateFlip(FlipirajSve)
-            Return img
+            ' Turned on a copy: libgdiplus leaves a bitmap that a Graphics has drawn on unchanged by
+            ' a mirror without a turn.
+            Dim turned As Image = img.Clone()
+            turned.RotateFlip(FlipirajSve)
+            Return turned
         End Function
 
         ''' <summary>

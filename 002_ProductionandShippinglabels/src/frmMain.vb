@@ -208,13 +208,13 @@ Public Class frmMain
         RemoveBordersFromBarcodes()
         currentBarcode = CType(sender, PictureBox)
         currentBarcode.BorderStyle = Windows.Forms.BorderStyle.FixedSingle
+        ' Stops Text1's and bcType's change handlers from re-rendering while the controls are filled in.
+        PauzaKreiranja = True
         Text1.Text = CStr(sender.tag)
         Try
             ' Restores the panel from the clicked barcode's saved settings. An empty or malformed
             ' description throws partway and leaves the remaining controls unchanged.
             Dim dijelovi() As String = Split(currentBarcode.AccessibleDescription, "^|^")
-            ' Stops bcType's change handler from re-rendering while the controls are filled in.
-            PauzaKreiranja = True
 
             humRead.Checked = dijelovi(0)
             bcType.SelectedIndex = dijelovi(1)
@@ -466,7 +466,7 @@ Public Class frmMain
     ''' </summary>
     Private Sub RotateImage()
         Try
-            currentPicture.Image.RotateFlip(RotateFlipType.Rotate90FlipNone)
+            currentPicture.Image = RotateFlipped(currentPicture.Image, RotateFlipType.Rotate90FlipNone)
             currentPicture.Refresh()
         Catch ex As Exception
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -502,7 +502,7 @@ Public Class frmMain
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         If IsNothing(currentPicture) Then Exit Sub
-        currentPicture.Image.RotateFlip(RotateFlipType.RotateNoneFlipX)
+        currentPicture.Image = RotateFlipped(currentPicture.Image, RotateFlipType.RotateNoneFlipX)
         currentPicture.Refresh()
     End Sub
 
@@ -958,7 +958,7 @@ Public Class frmMain
 
     Private Sub SavePictureBox2File(ByVal img As PictureBox, ByVal Folder_ As String)
         Try
-            If Not img.Image Is Nothing Then img.Image.Save(Path.Combine(Folder_, img.Name & ".tmp"))
+            If Not img.Image Is Nothing Then img.Image.Save(Path.Combine(Folder_.Replace("\"c, Path.DirectorySeparatorChar), img.Name & ".tmp"))
         Catch ex As Exception
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
@@ -1011,7 +1011,7 @@ Public Class frmMain
 
                         Dim tempPictureBox As New PictureBox()
                         tempPictureBox.Name = tagse
-                        tempPictureBox.Image = Image.FromFile(PictureSource)
+                        tempPictureBox.Image = Image.FromFile(PictureSource.Replace("\"c, Path.DirectorySeparatorChar))
                         tempPictureBox.SizeMode = PictureBoxSizeMode.Zoom
                         currentPicture = tempPictureBox
 
@@ -1088,11 +1088,11 @@ Public Class frmMain
                         bbc.UPC_ = "183UC239AGV3H89K02M00NK"
                         bbc.Alignment = Biblioteka.AlignmentPositions.bcBOTTOM
 
+                        PauzaKreiranja = True
                         Text1.Text = Trim(LineInput(1))
                         tempPB.AccessibleDescription = LineInput(1)
 
                         Dim dijelovi() As String = Split(tempPB.AccessibleDescription, "^|^")
-                        PauzaKreiranja = True
 
                         humRead.Checked = dijelovi(0)
                         bcType.SelectedIndex = dijelovi(1)

@@ -1,0 +1,60 @@
+' Stand-in for the panel's DrawToBitmap (System.Windows.Forms.Panel), compiled into PSL: Mono's
+' Control.DrawToBitmap paints the control alone, not its child controls, so the printed label
+' came out blank. This Panel paints itself and then its children as Windows does, in the order
+' of Controls (the top of the z-order first, each later child over it).
+Namespace Global.System.Windows.Forms
+
+    Public Class Panel
+        Inherits ScrollableControl
+
+        Private border As BorderStyle = BorderStyle.None
+
+        Public Sub New()
+            TabStop = False
+            SetStyle(ControlStyles.Selectable, False)
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
+        End Sub
+
+        Public Property BorderStyle As BorderStyle
+            Get
+                Return border
+            End Get
+            Set(value As BorderStyle)
+                border = value
+                UpdateStyles()
+                If IsHandleCreated Then RecreateHandle()
+            End Set
+        End Property
+
+        Protected Overrides ReadOnly Property CreateParams As CreateParams
+            Get
+                Dim cp As CreateParams = MyBase.CreateParams
+                If border = BorderStyle.FixedSingle Then cp.Style = cp.Style Or &H800000
+                If border = BorderStyle.Fixed3D Then cp.ExStyle = cp.ExStyle Or &H200
+                Return cp
+            End Get
+        End Property
+
+        Public Shadows Sub DrawToBitmap(bitmap As Drawing.Bitmap, targetBounds As Drawing.Rectangle)
+            Using g As Drawing.Graphics = Drawing.Graphics.FromImage(bitmap)
+                g.SetClip(targetBounds)
+                g.TranslateTransform(targetBounds.X, targetBounds.Y)
+                Paint(Me, g)
+                For Each child As Control In Controls
+                    If Not child.Visible Then Continue For
+                    Dim state As Drawing.Drawing2D.GraphicsState = g.Save()
+                    g.TranslateTransform(child.Left, child.Top)
+                    g.IntersectClip(New Drawing.Rectangle(0, 0, child.Width, child.Height))
+                    Paint(child, g)
+                    g.Restore(state)
+                Next
+            End Using
+        End Sub
+
+        Private Sub Paint(c As Control, g As Drawing.Graphics)
+            Dim e As New PaintEventArgs(g, c.ClientRectangle)
+            InvokePaintBackground(c, e)
+            InvokePaint(c, e)
+        End Sub
+    End Class
+End Namespace
