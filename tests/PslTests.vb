@@ -56,6 +56,7 @@ Public Class PslTests
     ''' <summary>In the child: shows PSL's window as its start does, then runs the job on it.</summary>
     Public Shared Function Child() As Integer
         Try
+            Application.SetCompatibleTextRenderingDefault(False) ' as PSL's start (My.Application) does
             Harness.Reset()
             psl = Production_and_Shipping_labels.My.MyProject.Forms.frmMain
             psl.Show()
@@ -143,7 +144,9 @@ Public Class PslTests
         psl.cLabelText.Text = "Hello"
         psl.Button9.PerformClick()
         Dim lb = psl.LabelLayout.Controls.OfType(Of Label).Single()
-        Check(lb.Text = "Hello", "text added")
+        Dim shot As New Bitmap(lb.Width, lb.Height)
+        lb.DrawToBitmap(shot, New Rectangle(Point.Empty, lb.Size))
+        Check(lb.Text = "Hello" AndAlso Enumerable.Range(0, lb.Width).Any(Function(x) shot.GetPixel(x, lb.Height \ 2).GetBrightness() < 0.5), "text added and shown")
         psl.cLabelText.Text = "World"
         psl.Button10.PerformClick()
         PickColor(psl.Button2, Color.Yellow)
