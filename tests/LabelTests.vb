@@ -77,6 +77,7 @@ Public Class LabelTests
     End Function
 
     Private Shared Sub ClickLink(link As LinkLabel)
+        SameMinute()
         Raise(link, "LinkClicked", New LinkLabelLinkClickedEventArgs(link.Links(0)))
     End Sub
 
@@ -93,6 +94,11 @@ Public Class LabelTests
         Check(Windows(PslTitle) = 1 AndAlso Not Process.GetProcessById(pids(0)).HasExited, "PSL stays open without an error box")
         Process.GetProcessById(pids(0)).Kill()
         WaitFor(Function() Windows(PslTitle) = 0, "PSL ended")
+    End Sub
+
+    ''' <summary>PSL checks the identifier against the minute it starts in: keeps a start off a minute's end.</summary>
+    Friend Shared Sub SameMinute()
+        If Now.Second > 50 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
     End Sub
 
     Friend Shared Function Windows(title As String) As Integer

@@ -40,7 +40,7 @@ Public Class PslTests
         Directory.CreateDirectory(Dir)
         Dim start As String = Path.Combine(Dir, "start.psl")
         File.WriteAllText(start, "")
-        If Now.Second > 50 Then Threading.Thread.Sleep((61 - Now.Second) * 1000) ' the identifier holds the minute
+        LabelTests.SameMinute()
         Dim id As String
         Using inventory As New Inventory_Control_2017.frmMain
             id = inventory.encryptedString(Format(Now, "ddhhYYYYmm"))
