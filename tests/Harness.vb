@@ -138,6 +138,11 @@ Public Module Harness
     Public Sub Check(condition As Boolean, what As String)
         If Not condition Then Throw New Exception(what & ". Messages: " & String.Join(" | ", Messages))
     End Sub
+
+    ''' <summary>Raises a control's event as the user's action does, e.g. Raise(link, "LinkClicked", args).</summary>
+    Public Sub Raise(c As Control, eventName As String, e As EventArgs)
+        c.GetType().GetMethod("On" & eventName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
+    End Sub
 End Module
 
 ''' <summary>Runs Inventory as its own process, for the jobs that end the program, and drives it with xdotool.</summary>

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Inventory_Control_2017
 
 ''' <summary>Items on the first tab: search, details, new and changed items, categories, settings.</summary>
@@ -15,10 +14,6 @@ Public Class ItemTests
             "(2,'000042','O''Neil 5"" hose','','Garden','','','M','',0,0,0,'0','',0)," &
             "(2,'000005','Old hammer','','Tools','Hand','Hammers','EA','',0,0,0,'0','',-1)," &
             "(2,'000006','Čekić','','Tools','Hand','Hammers','EA','',0,0,0,'0','',0)")
-    End Sub
-
-    Private Shared Sub Raise(c As Control, method As String, e As EventArgs)
-        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
     End Sub
 
     Private Shared Function List(c As ListControl) As String
@@ -74,7 +69,7 @@ Public Class ItemTests
     Public Sub TestBrowseByCategory()
         Seed()
         Dim main = StartInventory()
-        Raise(main.CheckBox5, "OnClick", EventArgs.Empty)
+        Raise(main.CheckBox5, "Click", EventArgs.Empty)
         Check(main.CheckBox5.Checked AndAlso Not main.TextBox1.Enabled, "browse by category turns the text search off")
         Choose(main.ComboBox5, "Tools")
         Check(List(main.ListBox1) = "Čekić|Claw hammer|Drill|Hand saw", "Tools: " & List(main.ListBox1))
@@ -87,7 +82,7 @@ Public Class ItemTests
         Dim main = StartInventory()
         main.TextBox2.Focus()
         main.TextBox2.Text = "42"
-        Raise(main.TextBox2, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Raise(main.TextBox2, "KeyDown", New KeyEventArgs(Keys.Enter))
         Check(List(main.ListBox1) = "O'Neil 5"" hose", "42: " & List(main.ListBox1))
         Reply("OK")
         main.TextBox2.Text = "4x"
@@ -175,7 +170,7 @@ Public Class ItemTests
         main.ListBox1.SelectedItem = "Claw hammer"
         For Each answer As String In {"Cancel", "Yes", "No"}
             main.TextBox5.Text = answer
-            Raise(main.TextBox5, "OnKeyDown", New KeyEventArgs(Keys.A))
+            Raise(main.TextBox5, "KeyDown", New KeyEventArgs(Keys.A))
             Reply(answer)
             If answer = "Yes" Then Reply("OK")
             main.ListBox1.SelectedItem = If(main.TextBox4.Text = "Claw hammer", "Hand saw", "Claw hammer")

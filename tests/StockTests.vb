@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Inventory_Control_2017
 
 ''' <summary>Stock per location, locations and suppliers (frmMain tabs 1 and 4, frmSupply, frmAddressBook).</summary>
@@ -24,7 +23,7 @@ Public Class StockTests
 
     ' A click on a grid cell's button, as the grid raises it for the mouse.
     Private Sub ClickCell(grid As DataGridView, row As Integer, col As Integer)
-        grid.GetType().GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(col, row)})
+        Raise(grid, "CellContentClick", New DataGridViewCellEventArgs(col, row))
         Pump()
     End Sub
 
@@ -57,7 +56,7 @@ Public Class StockTests
         main.Button5.PerformClick()
         Check(main.DataGridView2.RowCount = 2 AndAlso CStr(main.DataGridView2.Rows(1).Cells(1).Value) = "B2", "B2 added to the grid")
         main.TextBox14.Text = "C3"
-        main.TextBox14.GetType().GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main.TextBox14, {New KeyEventArgs(Keys.Enter)})
+        Raise(main.TextBox14, "KeyDown", New KeyEventArgs(Keys.Enter))
         Check(main.DataGridView2.RowCount = 3, "Enter adds C3")
         main.TextBox14.Text = "a1"
         Reply("OK")
