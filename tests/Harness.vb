@@ -127,6 +127,13 @@ Public Module Harness
         Return main
     End Function
 
+    ''' <summary>The program's open form of the given type, once it has opened.</summary>
+    Public Function Opened(Of T As Form)() As T
+        WaitFor(Function() Application.OpenForms.OfType(Of T).Any(), GetType(T).Name)
+        Pump()
+        Return Application.OpenForms.OfType(Of T).First()
+    End Function
+
     Public Sub CloseAll()
         Ticker.Stop()
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
@@ -147,9 +154,11 @@ End Module
 
 ''' <summary>Runs Inventory as its own process, for the jobs that end the program, and drives it with xdotool.</summary>
 Public Module Outside
-    Public Function RunInventory() As Process
-        Dim start As New ProcessStartInfo("mono", """" & Path.Combine(Folder, "Inventory Control 2017.exe") & """") With {.UseShellExecute = False, .WorkingDirectory = Folder}
+    Public Function RunInventory(Optional from As String = Nothing, Optional proxy As String = Nothing) As Process
+        from = If(from, Folder)
+        Dim start As New ProcessStartInfo("mono", """" & Path.Combine(from, "Inventory Control 2017.exe") & """") With {.UseShellExecute = False, .WorkingDirectory = from}
         start.EnvironmentVariables("MONO_IOMAP") = "all"
+        If proxy IsNot Nothing Then start.EnvironmentVariables("http_proxy") = proxy
         Return Process.Start(start)
     End Function
 

@@ -102,9 +102,7 @@ Public Class LabelTests
     End Sub
 
     Friend Shared Function Windows(title As String) As Integer
-        Using p = Process.Start(New ProcessStartInfo("xdotool", "search --onlyvisible --name """ & title.Replace("(", "\(").Replace(")", "\)") & "$""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Return p.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length
-        End Using
+        Return Xdotool("search --onlyvisible --name """ & title.Replace("(", "\(").Replace(")", "\)") & "$""").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length
     End Function
 
     ''' <summary>What a standard reader (zbarimg) reads from the picture: "SYMBOLOGY:text".</summary>

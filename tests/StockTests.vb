@@ -36,12 +36,6 @@ Public Class StockTests
         Pump(100)
     End Sub
 
-    Private Function Opened(Of T As Form)() As T
-        WaitFor(Function() Application.OpenForms.OfType(Of T).Any(), GetType(T).Name)
-        Pump()
-        Return Application.OpenForms.OfType(Of T).First()
-    End Function
-
     Private Function Cells(row As DataGridViewRow) As String
         Return String.Join("|", row.Cells.Cast(Of DataGridViewCell).Take(8).Select(Function(c) CStr(c.Value)))
     End Function

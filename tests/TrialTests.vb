@@ -20,11 +20,6 @@ Public Class TrialTests
         End Using
     End Function
 
-    Private Function Trial() As Inventory_Control_2017.frmTrial
-        WaitFor(Function() Application.OpenForms.OfType(Of Inventory_Control_2017.frmTrial).Any(), "frmTrial")
-        Return Application.OpenForms.OfType(Of Inventory_Control_2017.frmTrial).First()
-    End Function
-
     ' OK on the program's message box, after the time a user takes to read it (Mono writes the
     ' registry a few seconds after a change).
     Private Sub AnswerMessage()
@@ -46,14 +41,14 @@ Public Class TrialTests
         CloseAll()
         FirstRunDaysAgo(1)
         Dim main = StartInventory()
-        Dim form = Trial()
+        Dim form = Opened(Of Inventory_Control_2017.frmTrial)()
         Check(main.Text.EndsWith(" - Trial version") AndAlso Not main.Enabled AndAlso form.TopMost, "trial form over the disabled window: " & main.Text)
         Check(form.TextBox1.Text = firstKey AndAlso firstKey.Length = 16, "the same install key on every start: " & form.TextBox1.Text)
         form.Button2.PerformClick()
         Pump()
         Check(main.Enabled AndAlso form.IsDisposed, "Continue gives the window back")
         ClickOn(main.LinkLabel8)
-        Check(Trial().Visible AndAlso Not main.Enabled, "LinkLabel8 opens the trial form")
+        Check(Opened(Of Inventory_Control_2017.frmTrial)().Visible AndAlso Not main.Enabled, "LinkLabel8 opens the trial form")
     End Sub
 
     Public Sub TestTrialOverKeepsFormAndClosingEnds()

@@ -55,9 +55,7 @@ Public Class UpdateTests
         Dim original As Byte() = File.ReadAllBytes(exe)
         Dim proxy As String = Nothing
         Dim server = Serve(Nothing, proxy)
-        Dim start As New Diagnostics.ProcessStartInfo("mono", """" & exe & """") With {.UseShellExecute = False, .WorkingDirectory = Work}
-        start.EnvironmentVariables("http_proxy") = proxy
-        Dim program = Diagnostics.Process.Start(start)
+        Dim program = RunInventory(Work, proxy)
         Try
             Dim main As String = WaitWindow("^Inventory 2017 version")
             For Each settingsTabThenCheckForUpdates As String In {" 140 10", " 50 210"}
