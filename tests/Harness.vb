@@ -164,10 +164,32 @@ Public Module Outside
 
     ''' <summary>Clicks a point given in the window's design size; Mono scales forms to its font.</summary>
     Public Sub ClickAt(window As String, designWidth As Integer, x As Integer, y As Integer)
-        Dim width As Integer = CInt(Xdotool("getwindowgeometry --shell " & window).Split(CChar(vbLf)).First(Function(l) l.StartsWith("WIDTH=")).Substring(6))
-        Xdotool(String.Format("mousemove --window {0} {1} {2} click 1", window, CInt(x * width / designWidth), CInt(y * width / designWidth)))
+        Dim width As Integer = Size(window).Width
+        ClickAt(window, CInt(x * width / designWidth), CInt(y * width / designWidth))
+    End Sub
+
+    ''' <summary>Clicks the first button of another program's message box, as a user does: OK, or Yes
+    ''' beside No. Mono lays the buttons out in a row at the bottom, around the middle.</summary>
+    Public Sub ClickFirstButton(box As String, buttons As Integer)
+        Dim s As Drawing.Size = Size(box)
+        ClickAt(box, s.Width \ 2 - (buttons - 1) * 45, s.Height - 22)
+    End Sub
+
+    ''' <summary>Closes another program's window with the close button on its title bar (openbox's).</summary>
+    Public Sub ClickClose(window As String)
+        ClickAt(window, Size(window).Width - 12, -9)
+    End Sub
+
+    ' Mouse clicks reach another program's window whichever window has the keyboard.
+    Private Sub ClickAt(window As String, x As Integer, y As Integer)
+        Xdotool(String.Format("mousemove --window {0} {1} {2} click 1", window, x, y))
         Threading.Thread.Sleep(300)
     End Sub
+
+    Private Function Size(window As String) As Drawing.Size
+        Dim shell As String() = Xdotool("getwindowgeometry --shell " & window).Split(CChar(vbLf))
+        Return New Drawing.Size(CInt(shell.First(Function(l) l.StartsWith("WIDTH=")).Substring(6)), CInt(shell.First(Function(l) l.StartsWith("HEIGHT=")).Substring(7)))
+    End Function
 End Module
 
 ''' <summary>Helpers for clicks that have no button, Mono's file and folder dialogs, and windows of other programs.</summary>

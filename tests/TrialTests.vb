@@ -22,10 +22,10 @@ Public Class TrialTests
 
     ' OK on the program's message box, after the time a user takes to read it (Mono writes the
     ' registry a few seconds after a change).
-    Private Sub AnswerMessage()
-        Dim box As String = WaitWindow("^Inventory 2017 version")
+    Private Sub AnswerMessage(Optional main As String = "")
+        Dim box As String = WaitWindow("^Inventory 2017 version", main)
         Threading.Thread.Sleep(4000)
-        Xdotool("windowactivate --sync " & box & " key Return")
+        ClickFirstButton(box, 1)
     End Sub
 
     Private Sub Ends(p As Process, what As String)
@@ -60,7 +60,7 @@ Public Class TrialTests
                 ClickAt(form, 420, 363, 132)
                 Threading.Thread.Sleep(1000)
                 Check(Not p.HasExited AndAlso Xdotool("search --onlyvisible --name Registration").Trim() = form, "Continue keeps the form when the trial is over")
-                Xdotool("windowactivate --sync " & form & " key alt+F4")
+                ClickClose(form)
                 Ends(p, "closing the trial form")
             End Using
         Next
@@ -69,11 +69,11 @@ Public Class TrialTests
     Public Sub TestWrongLicenceCodeIsClearedAndEnds()
         FirstRunDaysAgo(1)
         Using p As Process = RunInventory()
-            Dim form As String = WaitWindow("Registration")
+            Dim form As String = WaitWindow("Registration"), main As String = WaitWindow("^Inventory 2017 version")
             ClickAt(form, 420, 250, 98)
-            Xdotool("type 123456789")
+            Xdotool("type --window " & form & " 123456789")
             ClickAt(form, 420, 145, 132)
-            AnswerMessage()
+            AnswerMessage(main)
             Ends(p, "a wrong licence code")
         End Using
         Check(CStr(Value("License")) = "", "the wrong code is cleared")

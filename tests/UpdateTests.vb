@@ -62,8 +62,8 @@ Public Class UpdateTests
                 Pump(1000)
                 Xdotool("mousemove --window " & main & settingsTabThenCheckForUpdates & " click 1")
             Next
-            Xdotool("windowactivate --sync " & WaitWindow("^Inventory 2017 version", main) & " key Return")
-            Xdotool("windowactivate --sync " & WaitWindow("^1\.0\.0\.0$") & " key Return")
+            ClickFirstButton(WaitWindow("^Inventory 2017 version", main), 2)
+            ClickFirstButton(WaitWindow("^1\.0\.0\.0$"), 1)
             WaitFor(Function() program.HasExited, "the program to end for its restart")
             Dim update As Byte() = File.ReadAllBytes(Path.Combine(Folder, "../../../../stubs/update-server/Download/inv.update"))
             Check(File.ReadAllBytes(Path.Combine(Work, "Inventory Control 2017.old")).SequenceEqual(original) AndAlso
