@@ -181,7 +181,7 @@ Public Module Outside
     End Sub
 
     ' Mouse clicks reach another program's window whichever window has the keyboard.
-    Private Sub ClickAt(window As String, x As Integer, y As Integer)
+    Public Sub ClickAt(window As String, x As Integer, y As Integer)
         Xdotool(String.Format("mousemove --window {0} {1} {2} click 1", window, x, y))
         Threading.Thread.Sleep(300)
     End Sub

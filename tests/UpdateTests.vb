@@ -58,10 +58,10 @@ Public Class UpdateTests
         Dim program = RunInventory(Work, proxy)
         Try
             Dim main As String = WaitWindow("^Inventory 2017 version")
-            For Each settingsTabThenCheckForUpdates As String In {" 140 10", " 50 210"}
-                Pump(1000)
-                Xdotool("mousemove --window " & main & settingsTabThenCheckForUpdates & " click 1")
-            Next
+            Pump(1000)
+            ClickAt(main, 140, 10) ' the Settings tab
+            Pump(1000)
+            ClickAt(main, 50, 210) ' Check for updates
             ClickFirstButton(WaitWindow("^Inventory 2017 version", main), 2)
             ClickFirstButton(WaitWindow("^1\.0\.0\.0$"), 1)
             WaitFor(Function() program.HasExited, "the program to end for its restart")
