@@ -46,24 +46,25 @@ Public Class LabelTests
     End Sub
 
     Public Sub TestBarcodesReadBackBarByBar()
-        For Each c In {Tuple.Create(bc_Tip.CODE128, "IA123-56T711", "CODE-128", 46), Tuple.Create(bc_Tip.CODE128, "12345678", "CODE-128", 22),
-                       Tuple.Create(bc_Tip.CODE128A, "AB" & vbTab & "C-12", "CODE-128", 31), Tuple.Create(bc_Tip.CODE128B, "Ab-z9", "CODE-128", 25),
-                       Tuple.Create(bc_Tip.CODE128C, "123456", "CODE-128", 19), Tuple.Create(bc_Tip.CODE39, "AB-12", "CODE-39", 35)}
-            Dim img = New Barcode().Encode(c.Item1, c.Item2, Color.Black, Color.White, 300, 60)
+        For Each c In {Tuple.Create(bc_Tip.CODE128, "IA123-56T711", "CODE-128", 46, 300), Tuple.Create(bc_Tip.CODE128, "12345678", "CODE-128", 22, 300),
+                       Tuple.Create(bc_Tip.CODE128A, "AB" & vbTab & "C-12", "CODE-128", 31, 300), Tuple.Create(bc_Tip.CODE128B, "Ab-z9", "CODE-128", 25, 300),
+                       Tuple.Create(bc_Tip.CODE128C, "123456", "CODE-128", 19, 300), Tuple.Create(bc_Tip.CODE39, "AB-12", "CODE-39", 35, 300),
+                       Tuple.Create(bc_Tip.CODE39, "HP22-ZN-0042", "CODE-39", 70, 220)} ' narrower wide bars at PSL's default width
+            Dim img = New Barcode().Encode(c.Item1, c.Item2, Color.Black, Color.White, c.Item5, 60)
             Check(Read(img) = c.Item3 & ":" & c.Item2 AndAlso Bars(img) = c.Item4, c.Item1.ToString() & " " & c.Item2 & ": " & Read(img) & ", bars " & Bars(img))
         Next
     End Sub
 
     Public Sub TestUnencodableTextRaises()
         For Each c In {Tuple.Create(bc_Tip.CODE128A, "ab"), Tuple.Create(bc_Tip.CODE128B, "é"), Tuple.Create(bc_Tip.CODE128C, "12A4"),
-                       Tuple.Create(bc_Tip.CODE128C, "123"), Tuple.Create(bc_Tip.CODE39, "ab")}
+                       Tuple.Create(bc_Tip.CODE128C, "123"), Tuple.Create(bc_Tip.CODE39, "ab"), Tuple.Create(bc_Tip.CODE39, New String("A"c, 30))}
             Dim raised As Boolean = False
             Try
                 Call New Barcode().Encode(c.Item1, c.Item2, Color.Black, Color.White, 300, 60)
             Catch ex As ArgumentException
                 raised = True
             End Try
-            Check(raised, c.Item1.ToString() & " " & c.Item2 & " raises")
+            Check(raised, c.Item1.ToString() & " " & c.Item2 & " raises") ' the last one does not fit in the width
         Next
     End Sub
 

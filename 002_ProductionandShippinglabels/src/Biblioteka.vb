@@ -52,7 +52,7 @@ Namespace Biblioteka
         Public Function Encode(ByVal type As bc_Tip, ByVal text As String, ByVal foreColor As Color, ByVal backColor As Color, ByVal width As Integer, ByVal height As Integer) As Image
             Dim widths As String
             If type = bc_Tip.CODE39 Then
-                widths = Code39Pattern(text)
+                widths = Code39Pattern(text, width)
             Else
                 widths = Code128Pattern(Code128Symbols(type, text))
             End If
@@ -60,6 +60,7 @@ Namespace Biblioteka
             For Each w As Char In widths
                 modules += Val(w)
             Next
+            If modules + 20 > width Then Throw New ArgumentException("The barcode does not fit in " & width & " pixels: make it wider or the text shorter.")
 
             Dim img As New Bitmap(width, height)
             Using g As Graphics = Graphics.FromImage(img), bars As New SolidBrush(foreColor)
@@ -93,16 +94,18 @@ Namespace Biblioteka
 
         ''' <summary>
         ''' Code 39: start and stop * around the text, a narrow space between characters and wide
-        ''' elements three modules wide.
+        ''' elements three modules wide, or two (the standard allows 2 to 3) where three do not fit
+        ''' in the width with the quiet zones.
         ''' </summary>
-        Private Function Code39Pattern(ByVal text As String) As String
+        Private Function Code39Pattern(ByVal text As String, ByVal width As Integer) As String
             For Each ch As Char In text
                 If ch = "*"c OrElse Code39Chars.IndexOf(ch) < 0 Then Throw New ArgumentException("Code 39 cannot encode '" & ch & "'.")
             Next
             Dim widths As New Text.StringBuilder
+            Dim wideWidth As String = If((text.Length + 2) * 16 - 1 + 20 > width, "2", "3")
             For Each ch As Char In "*" & text & "*"
                 For Each wide As Char In Code39Wide(Code39Chars.IndexOf(ch))
-                    widths.Append(If(wide = "1"c, "3", "1"))
+                    widths.Append(If(wide = "1"c, wideWidth, "1"))
                 Next
                 widths.Append("1")
             Next
