@@ -228,6 +228,12 @@ Public Class PslTests
         Dim png As String = Path.Combine(Dir, "page")
         Process.Start("pdftoppm", "-r 300 -png -singlefile """ & pdf & """ """ & png & """").WaitForExit()
         Check(LabelTests.Read(Image.FromFile(png & ".png")) = "CODE-128:IA123-56T711", "the layout on the page")
+        psl.NewToolStripMenuItem.PerformClick()
+        Pump()
+        Using x = Process.Start(New ProcessStartInfo("xwininfo", "-children -id " & psl.LabelLayout.Handle.ToString()) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim windows As String = x.StandardOutput.ReadToEnd()
+            Check(windows.Contains(" 0 children"), "New after a print leaves no item's window on the layout: " & windows)
+        End Using
     End Sub
 
     ''' <summary>Each item's name, place, size, text and settings.</summary>

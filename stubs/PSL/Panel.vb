@@ -1,7 +1,8 @@
 ' Stand-in for the panel's DrawToBitmap (System.Windows.Forms.Panel), compiled into PSL: Mono's
 ' Control.DrawToBitmap paints the control alone, not its child controls, so the printed label
 ' came out blank. This Panel paints itself and then its children as Windows does, in the order
-' of Controls (the top of the z-order first, each later child over it).
+' of Controls (the top of the z-order first, each later child over it). It draws its FixedSingle
+' frame itself, so that the print can take the frame away and give it back.
 Namespace Global.System.Windows.Forms
 
     Public Class Panel
@@ -13,6 +14,7 @@ Namespace Global.System.Windows.Forms
             TabStop = False
             SetStyle(ControlStyles.Selectable, False)
             SetStyle(ControlStyles.SupportsTransparentBackColor, True)
+            SetStyle(ControlStyles.ResizeRedraw, True)
         End Sub
 
         Public Property BorderStyle As BorderStyle
@@ -21,19 +23,16 @@ Namespace Global.System.Windows.Forms
             End Get
             Set(value As BorderStyle)
                 border = value
-                UpdateStyles()
-                If IsHandleCreated Then RecreateHandle()
+                Invalidate()
             End Set
         End Property
 
-        Protected Overrides ReadOnly Property CreateParams As CreateParams
-            Get
-                Dim cp As CreateParams = MyBase.CreateParams
-                If border = BorderStyle.FixedSingle Then cp.Style = cp.Style Or &H800000
-                If border = BorderStyle.Fixed3D Then cp.ExStyle = cp.ExStyle Or &H200
-                Return cp
-            End Get
-        End Property
+        ' Drawn here, not by a window style: a new window (RecreateHandle) left the children's old
+        ' windows on screen after they were disposed.
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            If border = BorderStyle.FixedSingle Then ControlPaint.DrawBorder(e.Graphics, ClientRectangle, Drawing.Color.Black, ButtonBorderStyle.Solid)
+        End Sub
 
         Public Shadows Sub DrawToBitmap(bitmap As Drawing.Bitmap, targetBounds As Drawing.Rectangle)
             Using g As Drawing.Graphics = Drawing.Graphics.FromImage(bitmap)
