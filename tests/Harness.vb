@@ -122,6 +122,7 @@ Public Module Harness
         Ticker.Start()
         Dim main As Inventory_Control_2017.frmMain = Inventory_Control_2017.My.MyProject.Forms.frmMain
         main.Show()
+        main.Activate() ' as Application.Run does after showing it
         WaitFor(Function() main.frmLoaded, "the Inventory window")
         Pump()
         Return main
@@ -186,7 +187,7 @@ Public Module Outside
         Threading.Thread.Sleep(300)
     End Sub
 
-    Private Function Size(window As String) As Drawing.Size
+    Public Function Size(window As String) As Drawing.Size
         Dim shell As String() = Xdotool("getwindowgeometry --shell " & window).Split(CChar(vbLf))
         Return New Drawing.Size(CInt(shell.First(Function(l) l.StartsWith("WIDTH=")).Substring(6)), CInt(shell.First(Function(l) l.StartsWith("HEIGHT=")).Substring(7)))
     End Function

@@ -20,16 +20,22 @@ Public Class TrialTests
         End Using
     End Function
 
-    ' OK on the program's message box, after the time a user takes to read it (Mono writes the
-    ' registry a few seconds after a change).
-    Private Sub AnswerMessage(Optional main As String = "")
-        Dim box As String = WaitWindow("^Inventory 2017 version", main)
+    ' OK on the program's message box (titled as the main window, which is shown too, and smaller), after
+    ' the time a user takes to read it (Mono writes the registry a few seconds after a change).
+    Private Sub AnswerMessage()
+        Dim windows As String() = {}
+        WaitFor(Function()
+                    windows = Xdotool("search --onlyvisible --name ""^Inventory 2017 version""").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                    Return windows.Length = 2
+                End Function, "the message box over the window", 30)
         Threading.Thread.Sleep(4000)
-        ClickFirstButton(box, 1)
+        ClickFirstButton(windows.OrderBy(Function(w) Size(w).Height).First(), 1)
     End Sub
 
     Private Sub Ends(p As Process, what As String)
-        Check(p.WaitForExit(15000), what & " ends the program")
+        Dim ended As Boolean = p.WaitForExit(15000)
+        If Not ended Then p.Kill() ' no window left for the next test
+        Check(ended, what & " ends the program")
     End Sub
 
     Public Sub TestLaterTrialDayShowsKeyAndContinues()
@@ -44,11 +50,16 @@ Public Class TrialTests
         Dim form = Opened(Of Inventory_Control_2017.frmTrial)()
         Check(main.Text.EndsWith(" - Trial version") AndAlso Not main.Enabled AndAlso form.TopMost, "trial form over the disabled window: " & main.Text)
         Check(form.TextBox1.Text = firstKey AndAlso firstKey.Length = 16, "the same install key on every start: " & form.TextBox1.Text)
-        form.Button2.PerformClick()
-        Pump()
-        Check(main.Enabled AndAlso form.IsDisposed, "Continue gives the window back")
-        ClickOn(main.LinkLabel8)
-        Check(Opened(Of Inventory_Control_2017.frmTrial)().Visible AndAlso Not main.Enabled, "LinkLabel8 opens the trial form")
+        CloseAll()
+        ' Started as the program starts (Application.Run), the window takes the mouse after Continue.
+        Using p As Process = RunInventory()
+            Dim trial As String = WaitWindow("Registration"), window As String = WaitWindow("^Inventory 2017 version")
+            ClickAt(trial, 420, 363, 132) ' Continue
+            ClickAt(window, 140, 10) ' the Settings tab
+            ClickAt(window, 70, 158) ' its register link
+            WaitWindow("Registration", trial)
+            p.Kill()
+        End Using
     End Sub
 
     Public Sub TestTrialOverKeepsFormAndClosingEnds()
@@ -69,11 +80,11 @@ Public Class TrialTests
     Public Sub TestWrongLicenceCodeIsClearedAndEnds()
         FirstRunDaysAgo(1)
         Using p As Process = RunInventory()
-            Dim form As String = WaitWindow("Registration"), main As String = WaitWindow("^Inventory 2017 version")
+            Dim form As String = WaitWindow("Registration")
             ClickAt(form, 420, 250, 98)
             Xdotool("type --window " & form & " 123456789")
             ClickAt(form, 420, 145, 132)
-            AnswerMessage(main)
+            AnswerMessage()
             Ends(p, "a wrong licence code")
         End Using
         Check(CStr(Value("License")) = "", "the wrong code is cleared")

@@ -45,15 +45,18 @@ Partial Public Class frmMain
                 Me.Close()
             End If
 
-            GetApplicationRegistry()
-            If kpljn_ = True Then
-                GroupBox10.Visible = False
-            End If
-
         Catch ex As Exception
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Close()
         End Try
+    End Sub
+
+    ' Once the window is shown: Mono leaves a window disabled before that deaf to the mouse when it is enabled again.
+    Private Sub frmMain_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        GetApplicationRegistry()
+        If kpljn_ = True Then
+            GroupBox10.Visible = False
+        End If
     End Sub
 
     Private Sub GetApplicationRegistry()
