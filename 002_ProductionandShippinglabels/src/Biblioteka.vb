@@ -102,6 +102,7 @@ Namespace Biblioteka
                 If ch = "*"c OrElse Code39Chars.IndexOf(ch) < 0 Then Throw New ArgumentException("Code 39 cannot encode '" & ch & "'.")
             Next
             Dim widths As New Text.StringBuilder
+            ' At three, each character and its gap take 16 modules.
             Dim wideWidth As String = If((text.Length + 2) * 16 - 1 + 20 > width, "2", "3")
             For Each ch As Char In "*" & text & "*"
                 For Each wide As Char In Code39Wide(Code39Chars.IndexOf(ch))
