@@ -46,21 +46,22 @@ Namespace Biblioteka
             "110000001 011000001 111000000 010010001 110010000 011010000 010000101 110000100 011000100 010101000 " &
             "010100010 010001010 000101010 010010100", " ")
 
+        ' The quiet zones on both sides of a symbol, ten modules each.
+        Private Const QuietModules As Integer = 20
         Private Const StartA As Integer = 103, StartB As Integer = 104, StartC As Integer = 105, StopSymbol As Integer = 106
         Private Const CodeA As Integer = 101, CodeB As Integer = 100, CodeC As Integer = 99
 
         Public Function Encode(ByVal type As bc_Tip, ByVal text As String, ByVal foreColor As Color, ByVal backColor As Color, ByVal width As Integer, ByVal height As Integer) As Image
             Dim widths As String
             If type = bc_Tip.CODE39 Then
-                widths = Code39Pattern(text, width)
+                widths = Code39Pattern(text, "3"c)
+                ' The standard allows wide elements of 2 to 3 narrow ones: 2 where 3 do not fit.
+                If ModuleCount(widths) + QuietModules > width Then widths = Code39Pattern(text, "2"c)
             Else
                 widths = Code128Pattern(Code128Symbols(type, text))
             End If
-            Dim modules As Integer = 0
-            For Each w As Char In widths
-                modules += Val(w)
-            Next
-            If modules + 20 > width Then Throw New ArgumentException("The barcode does not fit in " & width & " pixels: make it wider or the text shorter.")
+            Dim modules As Integer = ModuleCount(widths)
+            If modules + QuietModules > width Then Throw New ArgumentException("The barcode does not fit in " & width & " pixels: make it wider or the text shorter.")
 
             Dim img As New Bitmap(width, height)
             Using g As Graphics = Graphics.FromImage(img), bars As New SolidBrush(foreColor)
@@ -77,7 +78,7 @@ Namespace Biblioteka
                 End If
                 ' Whole-pixel modules keep every bar and space sharp; the symbol is centred with a
                 ' quiet zone of at least ten modules on each side, as the standards ask of a reader.
-                Dim moduleWidth As Integer = Math.Max(1, width \ (modules + 20))
+                Dim moduleWidth As Integer = Math.Max(1, width \ (modules + QuietModules))
                 Dim position As Integer = (width - modules * moduleWidth) \ 2
                 For i As Integer = 0 To widths.Length - 1
                     Dim w As Integer = Val(widths(i)) * moduleWidth
@@ -94,16 +95,13 @@ Namespace Biblioteka
 
         ''' <summary>
         ''' Code 39: start and stop * around the text, a narrow space between characters and wide
-        ''' elements three modules wide, or two (the standard allows 2 to 3) where three do not fit
-        ''' in the width with the quiet zones.
+        ''' elements the given number of modules wide.
         ''' </summary>
-        Private Function Code39Pattern(ByVal text As String, ByVal width As Integer) As String
+        Private Function Code39Pattern(ByVal text As String, ByVal wideWidth As Char) As String
             For Each ch As Char In text
                 If ch = "*"c OrElse Code39Chars.IndexOf(ch) < 0 Then Throw New ArgumentException("Code 39 cannot encode '" & ch & "'.")
             Next
             Dim widths As New Text.StringBuilder
-            ' At three, each character and its gap take 16 modules.
-            Dim wideWidth As String = If((text.Length + 2) * 16 - 1 + 20 > width, "2", "3")
             For Each ch As Char In "*" & text & "*"
                 For Each wide As Char In Code39Wide(Code39Chars.IndexOf(ch))
                     widths.Append(If(wide = "1"c, wideWidth, "1"))
@@ -111,6 +109,14 @@ Namespace Biblioteka
                 widths.Append("1")
             Next
             Return widths.ToString(0, widths.Length - 1)
+        End Function
+
+        Private Shared Function ModuleCount(ByVal widths As String) As Integer
+            Dim modules As Integer = 0
+            For Each w As Char In widths
+                modules += Val(w)
+            Next
+            Return modules
         End Function
 
         Private Function Code128Pattern(ByVal symbols As List(Of Integer)) As String
