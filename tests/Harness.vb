@@ -244,11 +244,16 @@ Public Module MoreHarness
         End Using
     End Function
 
+    ''' <summary>The ids of the shown windows whose title matches the pattern.</summary>
+    Public Function ShownWindows(pattern As String) As String()
+        Return Xdotool("search --onlyvisible --name """ & pattern & """").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+    End Function
+
     ''' <summary>Waits for a shown window whose title matches the pattern (other than the one given) and returns its id.</summary>
     Public Function WaitWindow(pattern As String, Optional except As String = "") As String
         Dim found As String = Nothing
         WaitFor(Function()
-                    found = Xdotool("search --onlyvisible --name """ & pattern & """").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault(Function(w) w <> except)
+                    found = ShownWindows(pattern).FirstOrDefault(Function(w) w <> except)
                     Return found IsNot Nothing
                 End Function, "a window " & pattern, 30)
         Threading.Thread.Sleep(500)

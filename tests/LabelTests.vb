@@ -103,7 +103,7 @@ Public Class LabelTests
     End Sub
 
     Friend Shared Function Windows(title As String) As Integer
-        Return Xdotool("search --onlyvisible --name """ & title.Replace("(", "\(").Replace(")", "\)") & "$""").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length
+        Return ShownWindows(title.Replace("(", "\(").Replace(")", "\)") & "$").Length
     End Function
 
     ''' <summary>What a standard reader (zbarimg) reads from the picture: "SYMBOLOGY:text".</summary>

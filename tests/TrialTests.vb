@@ -25,7 +25,7 @@ Public Class TrialTests
     Private Sub AnswerMessage()
         Dim windows As String() = {}
         WaitFor(Function()
-                    windows = Xdotool("search --onlyvisible --name ""^Inventory 2017 version""").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                    windows = ShownWindows("^Inventory 2017 version")
                     Return windows.Length = 2
                 End Function, "the message box over the window", 30)
         Threading.Thread.Sleep(4000)
@@ -70,7 +70,7 @@ Public Class TrialTests
                 Dim form As String = WaitWindow("Registration")
                 ClickAt(form, 420, 363, 132)
                 Threading.Thread.Sleep(1000)
-                Check(Not p.HasExited AndAlso Xdotool("search --onlyvisible --name Registration").Trim() = form, "Continue keeps the form when the trial is over")
+                Check(Not p.HasExited AndAlso ShownWindows("Registration").SequenceEqual({form}), "Continue keeps the form when the trial is over")
                 ClickClose(form)
                 Ends(p, "closing the trial form")
             End Using
