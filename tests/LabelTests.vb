@@ -10,8 +10,7 @@ Public Class LabelTests
         Dim file As String = Path.Combine(dir, "IA123-56T711.psl")
         IO.File.Delete(file)
         Reply("No") : Reply("Yes")
-        main.FolderBrowserDialog1.SelectedPath = dir
-        OnDialog(Sub(f) Click(f, "OK"))
+        ChoosePath(dir)
         OnDialog(Sub(f) Click(f, "OK")) ' the file name offered is the item's name
         ClickLink(main.LinkLabel10)
         Check(IO.File.Exists(file), "new label file")
@@ -20,6 +19,14 @@ Public Class LabelTests
         Reply("Yes") : Reply("OK")
         ClickLink(main.LinkLabel11)
         Check(CStr(Sql("select LabelPath from ItemMaster")(0)(0)) = "" AndAlso main.LabelPath = "", "reference removed")
+        Dim label As String = "[Layout]" & vbCrLf & "0" & vbCrLf & Format(4, "0.000") & vbCrLf & Format(6, "0.000") & vbCrLf
+        IO.File.WriteAllText(file, label)
+        Reply("No") : Reply("Yes")
+        ChoosePath(dir)
+        OnDialog(Sub(f) Click(f, "OK"))
+        ClickLink(main.LinkLabel10)
+        Check(IO.File.ReadAllText(file) = label AndAlso CStr(Sql("select LabelPath from ItemMaster")(0)(0)) = file, "a label file of that name is kept and chosen")
+        WaitForPsl(file)
     End Sub
 
     Public Sub TestChosenLabelFileStartsPslEachTime()

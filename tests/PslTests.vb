@@ -116,6 +116,14 @@ Public Class PslTests
         Drag(AddressOf psl.PBs_MouseDown, AddressOf psl.PBs_MouseMove, first)
         psl.Button5.PerformClick()
         Check(first.IsDisposed AndAlso psl.LabelLayout.Controls.Count = 1 AndAlso LabelTests.Read(second.BackgroundImage) = "CODE-39:OTHER", "delete")
+        AddBarcode()
+        psl.TrackBar1.Value = 1
+        Raise(psl.TrackBar1, "Scroll", EventArgs.Empty)
+        psl.TrackBar4.Value = 5
+        Raise(psl.TrackBar4, "Scroll", EventArgs.Empty)
+        psl.PBs_MouseClick(second, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+        psl.Text1.Text = "OTHER2"
+        Check(second.Size = New Size(225, 65) AndAlso LabelTests.Read(second.BackgroundImage) = "CODE-39:OTHER2", "edited with its own turn and size: " & second.Size.ToString())
     End Sub
 
     Shared Sub Images()
@@ -179,10 +187,14 @@ Public Class PslTests
         psl.Text1.Text = "IA12"
         psl.TrackBar1.Value = 1
         Raise(psl.TrackBar1, "Scroll", EventArgs.Empty)
+        psl.TrackBar4.Value = 15
+        Raise(psl.TrackBar4, "Scroll", EventArgs.Empty)
         first.Location = New Point(30, 40)
         AddBarcode()
         psl.TrackBar1.Value = 0
         Raise(psl.TrackBar1, "Scroll", EventArgs.Empty)
+        psl.TrackBar4.Value = 5
+        Raise(psl.TrackBar4, "Scroll", EventArgs.Empty)
         psl.Text1.Text = "AB'12'C"
         psl.Button9.PerformClick()
         Raise(psl.PictureBox2, "Click", EventArgs.Empty)
@@ -200,6 +212,9 @@ Public Class PslTests
         Check(Layout() = before, "read back as saved: " & Layout() & " <> " & before)
         Check(LabelTests.Read(barcodes(0).BackgroundImage) = "CODE-39:IA12" AndAlso LabelTests.Read(barcodes(1).BackgroundImage) = "CODE-39:AB12C", "each barcode with its own text")
         Check(Pixel(psl.LabelLayout.Controls.OfType(Of PictureBox).Single(Function(c) c.Name = "pc3").Image, 5, 5) = Color.Red.ToArgb(), "the saved picture")
+        ChoosePath(Nothing)
+        psl.LoadProject.PerformClick()
+        Check(Layout() = before, "a cancelled Open keeps the layout")
         psl.NewToolStripMenuItem.PerformClick()
         Check(psl.LabelLayout.Controls.Count = 0, "new")
         psl.ExitToolStripMenuItem.PerformClick()
@@ -228,6 +243,10 @@ Public Class PslTests
         Dim png As String = Path.Combine(Dir, "page")
         Process.Start("pdftoppm", "-r 300 -png -singlefile """ & pdf & """ """ & png & """").WaitForExit()
         Check(LabelTests.Read(Image.FromFile(png & ".png")) = "CODE-128:IA123-56T711", "the layout on the page")
+        Using info = Process.Start(New ProcessStartInfo("pdfinfo", """" & pdf & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim page As String = info.StandardOutput.ReadToEnd()
+            Check(page.Contains(" 288 x 432 pts"), "a page of the label's 4 x 6 inches: " & page)
+        End Using
         psl.NewToolStripMenuItem.PerformClick()
         Pump()
         Using x = Process.Start(New ProcessStartInfo("xwininfo", "-children -id " & psl.LabelLayout.Handle.ToString()) With {.UseShellExecute = False, .RedirectStandardOutput = True})

@@ -30,11 +30,16 @@ Public Class UpdateTests
             WaitFor(Function() Messages.Count = 2, "the answer")
             Check(Messages(1).EndsWith(": Your version is up to date."), "same version")
 
+            File.WriteAllText(page, "World version: 10.0" & vbCrLf)
+            Reply("No") : ClickOn(main.LinkLabel9)
+            WaitFor(Function() Messages.Count = 3, "the answer")
+            Check(Messages(2).EndsWith(": The new version is available. Do you want to update your software now?"), "10.0 is newer than 1.0.0.0")
+
             server.Kill()
             server.WaitForExit()
             Reply("OK") : ClickOn(main.LinkLabel9)
-            WaitFor(Function() Messages.Count = 3, "the answer")
-            Check(Messages(2).Contains(": Failed to connect server."), "no server")
+            WaitFor(Function() Messages.Count = 4, "the answer")
+            Check(Messages(3).Contains(": Failed to connect server."), "no server")
         Finally
             If Not server.HasExited Then server.Kill()
             Environment.SetEnvironmentVariable("http_proxy", Nothing)
@@ -55,6 +60,10 @@ Public Class UpdateTests
         Dim original As Byte() = File.ReadAllBytes(exe)
         Dim proxy As String = Nothing
         Dim server = Serve(Nothing, proxy)
+        ' The download comes over HTTPS: Mono trusts the server's certificate authority while it lies in the user's trust store.
+        Dim authority As String = server.StandardOutput.ReadLine()
+        Dim trusted As String = Path.Combine(Directory.CreateDirectory(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), ".config/.mono/new-certs/Trust")).FullName, Path.GetFileName(authority))
+        File.Copy(authority, trusted, True)
         Dim program = RunInventory(Work, proxy)
         Try
             Dim main As String = WaitWindow("^Inventory 2017 version")
@@ -68,6 +77,10 @@ Public Class UpdateTests
             Dim update As Byte() = File.ReadAllBytes(Path.Combine(Folder, "../../../../stubs/update-server/Download/inv.update"))
             Check(File.ReadAllBytes(Path.Combine(Work, "Inventory Control 2017.old")).SequenceEqual(original) AndAlso
                   File.ReadAllBytes(exe).SequenceEqual(update) AndAlso Not File.Exists(Path.Combine(Work, "inv.update")), "exe renamed to .old and the download put in its place")
+            server.Kill()
+            server.WaitForExit()
+            Dim log As String = server.StandardError.ReadToEnd()
+            Check(log.Contains("CONNECT www.bridalia.com:443") AndAlso log.Contains("GET /Download/inv.update"), "downloaded over HTTPS: " & log)
             WaitWindow("^Inventory 2017 version")
         Finally
             For Each p As Diagnostics.Process In Diagnostics.Process.GetProcesses()
@@ -76,7 +89,8 @@ Public Class UpdateTests
                 Catch ex As IOException
                 End Try
             Next
-            server.Kill()
+            If Not server.HasExited Then server.Kill()
+            File.Delete(trusted)
             Directory.Delete(Work, True)
         End Try
     End Sub

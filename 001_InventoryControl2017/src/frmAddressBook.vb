@@ -169,8 +169,8 @@ Public Class frmAddressBook
         End Try
     End Sub
 
-    Private Sub DataGridView1_CellEnter(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellEnter
-        ' Entering a cell returns it to black, and CellEndEdit marks it again if the new value
+    Private Sub DataGridView1_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles DataGridView1.CellBeginEdit
+        ' Editing a cell returns it to black, and CellEndEdit marks it again if the new value
         ' fails.
         DataGridView1.Rows(e.RowIndex).Cells(1).Style.ForeColor = Color.Black
     End Sub

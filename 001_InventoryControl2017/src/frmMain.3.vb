@@ -144,7 +144,7 @@ Partial Public Class frmMain
             Dim Found As Boolean = False
             If Browser.DocumentText <> "" Then
                 Dim Lines_() As String = Split(Browser.DocumentText, vbNewLine)
-                For i As Integer = 0 To 5
+                For i As Integer = 0 To Math.Min(5, UBound(Lines_))
                     If Lines_(i).StartsWith("World version") Then
                         Dim partsV() As String = Split(Lines_(i), ":")
                         currentVersion = Trim(partsV(1))
@@ -155,7 +155,7 @@ Partial Public Class frmMain
             End If
             Browser.Dispose()
             If Found = True Then
-                If Replace(Application.ProductVersion, ".", "") < Replace(currentVersion, ".", "") Then
+                If New Version(Application.ProductVersion) < New Version(currentVersion) Then
                     Dim MsgResult As DialogResult
                     MsgResult = MessageBox.Show("The new version is available. Do you want to update your software now?", Me.Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                     If MsgResult = Windows.Forms.DialogResult.Yes Then
@@ -178,7 +178,7 @@ Partial Public Class frmMain
             If System.IO.File.Exists(Application.StartupPath & "\" & "Inventory Control 2017" & ".old") Then
                 System.IO.File.Delete(Application.StartupPath & "\" & "Inventory Control 2017" & ".old")
             End If
-            My.Computer.Network.DownloadFile("http://www.bridalia.com/Download/inv.update", Application.StartupPath & "\inv.update")
+            My.Computer.Network.DownloadFile("https://www.bridalia.com/Download/inv.update", Application.StartupPath & "\inv.update")
             Rename(Application.StartupPath & "\" & "Inventory Control 2017" & ".exe", Application.StartupPath & "\" & "Inventory Control 2017" & ".old")
             Rename(Application.StartupPath & "\inv.update", Application.StartupPath & "\" & "Inventory Control 2017" & ".exe")
             MessageBox.Show("Application need to restart to take changes.", (Application.ProductVersion), MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -229,8 +229,9 @@ Partial Public Class frmMain
                             FileName = InputBox("Enter File name:", "New filename", Me.TextBox4.Text.Trim)
                             If FileName.Trim <> "" Then 'user did not cancel input box
                                 Dim PathName As String = IO.Path.Combine(FilePath, FileName.Trim & ".psl")
-                                If Len(FileName) <= 250 Then
-                                    FileOpen(1, PathName, OpenMode.Output)
+                                If Len(PathName) <= 250 Then
+                                    ' Append makes the file, and leaves a label file of that name as it is.
+                                    FileOpen(1, PathName, OpenMode.Append)
                                     FileClose(1)
                                     If Class_db.UpdateLabel(TextBox4.Text.Trim, PathName) Then
                                         LabelPath = PathName
@@ -244,7 +245,7 @@ Partial Public Class frmMain
                         End If 'file path is trimmed empty (canceled) 
                     End If 'creating a new label choice was yes 
                 Else
-                    OpenFileDialog2.ShowDialog()
+                    If OpenFileDialog2.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Exit Sub
                     Dim filenameandpath As String
                     filenameandpath = OpenFileDialog2.FileName
                     If Len(filenameandpath) <= 250 Then

@@ -222,6 +222,10 @@ Public Class frmMain
             TrackBar1.Value = dijelovi(3)
             Button8.BackColor = System.Drawing.ColorTranslator.FromHtml(dijelovi(4))
             Button7.BackColor = System.Drawing.ColorTranslator.FromHtml(dijelovi(5))
+            ' Its rotation and mirror (PauzaKreiranja keeps this from rendering), then its size.
+            TrackBar1_Scroll(0, Nothing)
+            bcWidth.Text = Format(If(RotatePosition Mod 2 = 1, currentBarcode.Height, currentBarcode.Width) / (x / To_mm_coeficient), "0.000")
+            bcHeight.Text = Format(If(RotatePosition Mod 2 = 1, currentBarcode.Width, currentBarcode.Height) / (y / To_mm_coeficient), "0.000")
 
         Catch ex As Exception
 
@@ -754,22 +758,23 @@ Public Class frmMain
                 Dim printRectY As Decimal = 0.0
 
                 If ComboBox1.SelectedIndex = 0 Then
-                    printRectX = CType(CDec(gbW.Text) * (x), Decimal)
-                    printRectY = CType(CDec(gbH.Text) * (y), Decimal)
+                    printRectX = CType(CDec(gbW.Text) * (100), Decimal)
+                    printRectY = CType(CDec(gbH.Text) * (100), Decimal)
 
                 Else
-                    printRectX = CType(CDec(gbW.Text) * (x / CSng(To_mm_coeficient)), Decimal)
-                    printRectY = CType(CDec(gbH.Text) * (y / To_mm_coeficient), Decimal)
+                    printRectX = CType(CDec(gbW.Text) * (100 / CSng(To_mm_coeficient)), Decimal)
+                    printRectY = CType(CDec(gbH.Text) * (100 / To_mm_coeficient), Decimal)
                 End If
 
                 Dim customPaperSize As New PaperSize("Custom", Convert.ToInt32(printRectX), Convert.ToInt32(printRectY))
                 customPaperSize.PaperName = PaperKind.Custom
 
-                pd.PrinterSettings.DefaultPageSettings.PaperSize = customPaperSize
+                pd.DefaultPageSettings.PaperSize = customPaperSize
                 pd.PrinterSettings.Copies = pdialog.PrinterSettings.Copies
 
                 pd.Print()
             End If
+            pd.Dispose() : BMP.Dispose()
             returnZ_Index()
         Catch ex As Exception
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -965,11 +970,11 @@ Public Class frmMain
     End Sub
 
     Private Sub LoadProject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadProject.Click
-        CleanAll()
         Try
 
 
             If OpenFileDialog2.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
+                CleanAll()
                 Dim fn As String = OpenFileDialog2.FileName
                 Dim FileName As String = System.IO.Path.GetFileNameWithoutExtension(OpenFileDialog2.FileName)
                 Dim inDirectory As String = System.IO.Path.GetDirectoryName(OpenFileDialog2.FileName)
@@ -1158,6 +1163,9 @@ Public Class frmMain
                         If CheckBox1.Checked = True Then t += 4
                         If t = 7 Then t = 5 Else If t = 5 Then t = 7
                         bbc.FlipirajSve = CType(t, RotateFlipType)
+                        ' The saved box size, whose sides the odd quarter turns swapped (AutoSize_).
+                        bcWidth.Text = Format(If(RotatePosition Mod 2 = 1, H, W) / (x / To_mm_coeficient), "0.000")
+                        bcHeight.Text = Format(If(RotatePosition Mod 2 = 1, W, H) / (y / To_mm_coeficient), "0.000")
 
                         currentBarcode = tempPB
                         CreateLabel()
@@ -1191,9 +1199,9 @@ Public Class frmMain
 
     ''' <summary>
     ''' Runs once after a save. It deletes the old .jpg files, copies every remaining file in the
-    ''' folder to its name with a .jpg extension (pc3.tmp becomes pc3.jpg), then deletes the .tmp
-    ''' files. Each delete and copy swallows its own error, so one locked file does not stop the
-    ''' rest.
+    ''' folder to its name with a .jpg extension (pc3.tmp becomes pc3.jpg), and deletes each .tmp
+    ''' file once its copy stands. A failed copy is shown and keeps its .tmp file; neither it nor a
+    ''' locked old .jpg stops the rest.
     ''' </summary>
     Private Sub UnlockFilesDelay_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UnlockFilesDelay.Tick
         UnlockFilesDelay.Enabled = False
@@ -1215,18 +1223,15 @@ Public Class frmMain
             tempFileName = System.IO.Path.GetFileNameWithoutExtension(tempFile)
             Try
                 FileCopy(tempFile, FullPathIME + "\" + tempFileName + ".jpg")
+                ' A .tmp goes only once its copy stands, so a picture whose copy failed is kept.
+                If tempFile.EndsWith(".tmp") Then Kill(tempFile)
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End Try
 
 
 
         Next
-        Try
-            Kill(FullPathIME & "\*.tmp")
-        Catch ex As Exception
-
-        End Try
     End Sub
 
     Private Sub NewToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles NewToolStripMenuItem.Click
