@@ -4,7 +4,8 @@
 # names the server's full address; it is served by its path alone from the folder:
 # /inv/inv_Current_Version.html (the "World version: a.b.c.d" page, asked over HTTP) and
 # /Download/inv.update (the new program, asked over HTTPS: the proxy's CONNECT, then TLS with a
-# certificate for www.bridalia.com that is made at each start, signed by an authority made with it).
+# certificate for the update server's host name, made at each start and signed by an authority
+# made with it).
 # Usage: python3 server.py [PORT [FOLDER]]; PORT 0 or none takes a free port.
 # The first line printed is the port, the second the authority's certificate file, named as
 # Mono's trust store (~/.config/.mono/new-certs/Trust/) wants it.
