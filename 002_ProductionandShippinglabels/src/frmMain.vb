@@ -224,8 +224,7 @@ Public Class frmMain
             Button7.BackColor = System.Drawing.ColorTranslator.FromHtml(dijelovi(5))
             ' Its rotation and mirror (PauzaKreiranja keeps this from rendering), then its size.
             TrackBar1_Scroll(0, Nothing)
-            bcWidth.Text = Format(If(RotatePosition Mod 2 = 1, currentBarcode.Height, currentBarcode.Width) / (x / To_mm_coeficient), "0.000")
-            bcHeight.Text = Format(If(RotatePosition Mod 2 = 1, currentBarcode.Width, currentBarcode.Height) / (y / To_mm_coeficient), "0.000")
+            ShowBarcodeSize(currentBarcode.Width, currentBarcode.Height)
 
         Catch ex As Exception
 
@@ -372,6 +371,15 @@ Public Class frmMain
                 currentBarcode.Width = W
                 currentBarcode.Height = H
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' Puts a barcode box's size into bcWidth and bcHeight in the chosen unit. AutoSize_ swapped the
+    ''' box's sides for odd quarter turns, so RotatePosition must already be the barcode's own.
+    ''' </summary>
+    Private Sub ShowBarcodeSize(ByVal boxWidth As Integer, ByVal boxHeight As Integer)
+        bcWidth.Text = Format(If(RotatePosition Mod 2 = 1, boxHeight, boxWidth) / (x / To_mm_coeficient), "0.000")
+        bcHeight.Text = Format(If(RotatePosition Mod 2 = 1, boxWidth, boxHeight) / (y / To_mm_coeficient), "0.000")
     End Sub
 
     ''' <summary>
@@ -1163,9 +1171,8 @@ Public Class frmMain
                         If CheckBox1.Checked = True Then t += 4
                         If t = 7 Then t = 5 Else If t = 5 Then t = 7
                         bbc.FlipirajSve = CType(t, RotateFlipType)
-                        ' The saved box size, whose sides the odd quarter turns swapped (AutoSize_).
-                        bcWidth.Text = Format(If(RotatePosition Mod 2 = 1, H, W) / (x / To_mm_coeficient), "0.000")
-                        bcHeight.Text = Format(If(RotatePosition Mod 2 = 1, W, H) / (y / To_mm_coeficient), "0.000")
+                        ' The saved box size.
+                        ShowBarcodeSize(W, H)
 
                         currentBarcode = tempPB
                         CreateLabel()
