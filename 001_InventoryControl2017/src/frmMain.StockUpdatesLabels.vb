@@ -159,7 +159,7 @@ Partial Public Class frmMain
                     Dim MsgResult As DialogResult
                     MsgResult = MessageBox.Show("The new version is available. Do you want to update your software now?", Me.Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                     If MsgResult = Windows.Forms.DialogResult.Yes Then
-                        MiseÀJourEnLigne()
+                        UpdateOnline()
                     End If
                 Else
                     MessageBox.Show("Your version is up to date.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -173,7 +173,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub MiseÀJourEnLigne()
+    Private Sub UpdateOnline()
         Try
             If System.IO.File.Exists(Application.StartupPath & "\" & "Inventory Control 2017" & ".old") Then
                 System.IO.File.Delete(Application.StartupPath & "\" & "Inventory Control 2017" & ".old")
