@@ -35,8 +35,8 @@ Public Class frmMain
     ''' 96 DPI that is 96 per inch or about 3.78 per mm.
     ''' </summary>
     Dim To_mm_coeficient As Decimal = 1.0
-    Dim LabelWinInches As Decimal = 0
-    Dim LabelHinInches As Decimal = 0
+    Dim LabelWinPixels As Decimal = 0
+    Dim LabelHinPixels As Decimal = 0
 
 
     ''' <summary>
@@ -110,8 +110,8 @@ Public Class frmMain
         LabelLayout.Width = CType(4 * x, Integer)
         LabelLayout.Height = CType(6 * y, Integer)
 
-        LabelWinInches = 4 * x
-        LabelHinInches = 6 * y
+        LabelWinPixels = 4 * x
+        LabelHinPixels = 6 * y
 
         displayLayout()
         currentBarcode = Nothing
@@ -276,7 +276,7 @@ Public Class frmMain
         Next
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Text1.TextChanged
+    Private Sub Text1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Text1.TextChanged
         ' A lone apostrophe would leave nothing to encode.
         If (Trim(Text1.Text) <> "") And (Trim(Text1.Text) <> "'") Then CreateLabel()
     End Sub
@@ -999,13 +999,13 @@ Public Class frmMain
         Try
             FileOpen(1, FileName_, OpenMode.Input)
             Do While Not EOF(1)
-                Dim istp As String = LineInput(1)
+                Dim fileLine As String = LineInput(1)
 
                 ' Lines not starting with [ are skipped, which is how the unread colour lines of
                 ' images and barcodes are passed over.
-                If istp.StartsWith("[") Then
+                If fileLine.StartsWith("[") Then
                     'read tag 
-                    Dim tagse As String = Replace(Replace(istp, "[", ""), "]", "")
+                    Dim tagse As String = Replace(Replace(fileLine, "[", ""), "]", "")
 
                     If tagse.StartsWith("Layout") Then
                         ComboBox1.SelectedIndex = LineInput(1)
@@ -1145,9 +1145,9 @@ Public Class frmMain
                         ListOfBarcodes.Add(tempPB)
                         GlobalListOfObjects.Add(tempPB)
 
-                        Dim rmm As Integer = CType(Strings.Right(tagse, Len(tagse) - 2), Integer)
+                        Dim BarcodeNo As Integer = CType(Strings.Right(tagse, Len(tagse) - 2), Integer)
 
-                        If rmm >= GlobalNextID Then GlobalNextID = rmm + 1
+                        If BarcodeNo >= GlobalNextID Then GlobalNextID = BarcodeNo + 1
 
                         currentBarcode = tempPB
                         PauzaKreiranja = False
