@@ -648,7 +648,6 @@ Public Class Class_db
     Public Shared Function CatFound(str As String, catType As String, SubOf As String) As Boolean
         Dim flag As Boolean = False
         Try
-            Dim FrmM As frmMain = frmMain
             Using TheConnection As OleDb.OleDbConnection = New OleDb.OleDbConnection(dbProvider)
                 Dim CommandString As String = "SELECT * FROM Categories where CatTree=? and Category=? and SubOf=?"
                 Dim TheCommand As OleDb.OleDbCommand = New OleDb.OleDbCommand(CommandString, TheConnection)
@@ -670,10 +669,10 @@ Public Class Class_db
                 If Not flag Then
                     Select Case catType
                         Case "M"
-                            FrmM.ComboBox3.Items.Clear()
-                            FrmM.ComboBox4.Items.Clear()
+                            frmMain.ComboBox3.Items.Clear()
+                            frmMain.ComboBox4.Items.Clear()
                         Case "S"
-                            FrmM.ComboBox4.Items.Clear()
+                            frmMain.ComboBox4.Items.Clear()
                     End Select
                 End If
             End Using
@@ -685,7 +684,6 @@ Public Class Class_db
 
     Public Shared Sub CreateCat(str As String, catType As String, SubOf As String)
         Try
-            Dim FrmM As frmMain = frmMain
             Using TheConnection As OleDb.OleDbConnection = New OleDb.OleDbConnection(dbProvider)
                 ' CatTree is the level ("M", "S" or "C"). SubOf holds the name of the parent
                 ' category one level up.

@@ -296,7 +296,7 @@ Public Class frmMain
 
             ' Size in the chosen unit times pixels per unit, e.g. 2.292 in x 96 = 220 pixels. The
             ' result is rounded into an Integer.
-            W = CDec((bcWidth.Text)) * (x / CSng(To_mm_coeficient))
+            W = CDec(bcWidth.Text) * (x / To_mm_coeficient)
             H = CDec(bcHeight.Text) * (y / To_mm_coeficient)
             bbc.HumanReadable = (humRead.Checked)
 
@@ -392,7 +392,7 @@ Public Class frmMain
             LabelLayout.Height = CType(CDec(gbH.Text) * (y), Integer)
 
         Else
-            LabelLayout.Width = CType(CDec(gbW.Text) * (x / CSng(To_mm_coeficient)), Integer)
+            LabelLayout.Width = CType(CDec(gbW.Text) * (x / To_mm_coeficient), Integer)
             LabelLayout.Height = CType(CDec(gbH.Text) * (y / To_mm_coeficient), Integer)
         End If
     End Sub
@@ -522,7 +522,7 @@ Public Class frmMain
         Try
             ' TrackBar2 rests at 10 on a 0 to 20 scale. The offset from 10 is added to both sides
             ' in pixels, so dragging to 13 grows the box by 3 pixels.
-            Dim count As Double = CType(TrackBar2.Value - 10, Double)
+            Dim count As Double = TrackBar2.Value - 10
             If Not IsNothing(currentPicture) Then
                 currentPicture.Height += count
                 currentPicture.Width += count
@@ -537,7 +537,7 @@ Public Class frmMain
 
     Private Sub TrackBar3_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar3.Scroll
         Try
-            Dim count As Double = CType(TrackBar3.Value - 10, Double)
+            Dim count As Double = TrackBar3.Value - 10
             If Not IsNothing(currentBarcode) Then
                 If ComboBox1.SelectedIndex = 0 Then
                     ' One step is 0.01 inch or 0.1 mm, so dragging to 15 adds 0.05 in or 0.5 mm.
@@ -556,7 +556,7 @@ Public Class frmMain
 
     Private Sub TrackBar4_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar4.Scroll
         Try
-            Dim count As Double = CType(TrackBar4.Value - 10, Double)
+            Dim count As Double = TrackBar4.Value - 10
             If Not IsNothing(currentBarcode) Then
                 If ComboBox1.SelectedIndex = 0 Then
                     bcWidth.Text = CDbl(bcWidth.Text) + (count / 100)
@@ -766,12 +766,12 @@ Public Class frmMain
                 Dim printRectY As Decimal = 0.0
 
                 If ComboBox1.SelectedIndex = 0 Then
-                    printRectX = CType(CDec(gbW.Text) * (100), Decimal)
-                    printRectY = CType(CDec(gbH.Text) * (100), Decimal)
+                    printRectX = CDec(gbW.Text) * 100
+                    printRectY = CDec(gbH.Text) * 100
 
                 Else
-                    printRectX = CType(CDec(gbW.Text) * (100 / CSng(To_mm_coeficient)), Decimal)
-                    printRectY = CType(CDec(gbH.Text) * (100 / To_mm_coeficient), Decimal)
+                    printRectX = CDec(gbW.Text) * (100 / CSng(To_mm_coeficient))
+                    printRectY = CDec(gbH.Text) * (100 / To_mm_coeficient)
                 End If
 
                 Dim customPaperSize As New PaperSize("Custom", Convert.ToInt32(printRectX), Convert.ToInt32(printRectY))
@@ -984,8 +984,6 @@ Public Class frmMain
             If OpenFileDialog2.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
                 CleanAll()
                 Dim fn As String = OpenFileDialog2.FileName
-                Dim FileName As String = System.IO.Path.GetFileNameWithoutExtension(OpenFileDialog2.FileName)
-                Dim inDirectory As String = System.IO.Path.GetDirectoryName(OpenFileDialog2.FileName)
 
                 LoadFromFile(fn)
             End If
@@ -1114,7 +1112,7 @@ Public Class frmMain
                         Button8.BackColor = System.Drawing.ColorTranslator.FromHtml(dijelovi(4))
                         Button7.BackColor = System.Drawing.ColorTranslator.FromHtml(dijelovi(5))
 
-                        W = CDec((bcWidth.Text)) * (x / CSng(To_mm_coeficient)) * 3
+                        W = CDec(bcWidth.Text) * (x / To_mm_coeficient) * 3
                         H = CDec(bcHeight.Text) * (y / To_mm_coeficient)
                         bbc.HumanReadable = dijelovi(0)
 
@@ -1193,14 +1191,12 @@ Public Class frmMain
     Private Function fontToString(ByVal labelFont As Font) As Object
         Dim c = TypeDescriptor.GetConverter(GetType(Font))
         Dim str As String = c.ConvertToString(labelFont)
-        c = Nothing
         Return str
     End Function
 
     Private Function stringToFont(ByVal str As String) As Font
         Dim c = TypeDescriptor.GetConverter(GetType(Font))
         Dim resultFont As Font = c.ConvertFromString(str)
-        c = Nothing
         Return resultFont
     End Function
 
