@@ -38,19 +38,19 @@ Namespace Global.System.Windows.Forms
             Using g As Drawing.Graphics = Drawing.Graphics.FromImage(bitmap)
                 g.SetClip(targetBounds)
                 g.TranslateTransform(targetBounds.X, targetBounds.Y)
-                Paint(Me, g)
+                PaintControl(Me, g)
                 For Each child As Control In Controls
                     If Not child.Visible Then Continue For
                     Dim state As Drawing.Drawing2D.GraphicsState = g.Save()
                     g.TranslateTransform(child.Left, child.Top)
                     g.IntersectClip(New Drawing.Rectangle(0, 0, child.Width, child.Height))
-                    Paint(child, g)
+                    PaintControl(child, g)
                     g.Restore(state)
                 Next
             End Using
         End Sub
 
-        Private Sub Paint(c As Control, g As Drawing.Graphics)
+        Private Sub PaintControl(c As Control, g As Drawing.Graphics)
             Dim e As New PaintEventArgs(g, c.ClientRectangle)
             InvokePaintBackground(c, e)
             InvokePaint(c, e)
